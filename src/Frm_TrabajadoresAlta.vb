@@ -884,6 +884,10 @@ Public Class Frm_TrabajadoresAlta
         End If
     End Sub
 
+    Private Sub Frm_TrabajadoresAlta_Disposed(ByVal sender As Object, ByVal e As System.EventArgs)
+        CancelCaptureAndCloseReader(AddressOf OnCaptured)
+    End Sub
+
     Public Sub CancelarCaptura(ByVal OnCaptured As Reader.CaptureCallback)
         If Not Globales.LectAct Is Nothing Then
             CurrentReader.CancelCapture()
