@@ -1,8 +1,6 @@
 -- The store's local database (the Access file of the Jet connection), in SQLite's SQL, with the
 -- tables and columns the program uses. Dates are DATETIME so that they read back as dates; the
 -- times the code reads as "HH:mm" text are TEXT.
-PRAGMA journal_mode=WAL;
-
 CREATE TABLE AS_Empleados (
     AS_Id INTEGER, AS_Nombre TEXT, AS_Paterno TEXT, AS_Materno TEXT, AS_CveEmp TEXT,
     AS_TipoEmpleado INTEGER,

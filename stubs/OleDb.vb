@@ -15,7 +15,8 @@ Namespace Global.System.Data.OleDb
         Public Sub Open()
             If Base IsNot Nothing Then Throw New InvalidOperationException("The connection was not closed. The connection's current state is open.")
             Dim Archivo As String = Regex.Match(ConnectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase).Groups(1).Value
-            Base = New SqliteConnection("Data Source=" & Archivo & ";FailIfMissing=True;Default Timeout=30")
+            ' Jet lets one connection write while another reads; SQLite does so in WAL mode.
+            Base = New SqliteConnection("Data Source=" & Archivo & ";FailIfMissing=True;Journal Mode=WAL")
             Base.Open()
         End Sub
 
@@ -40,7 +41,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Friend Function Abre(ByVal Cmd As SqliteCommand) As OleDbDataReader
-            Lector = New OleDbDataReader(Cmd.ExecuteReader())
+            Lector = New OleDbDataReader(Cmd)
             Return Lector
         End Function
     End Class
@@ -51,7 +52,9 @@ Namespace Global.System.Data.OleDb
         Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Function ExecuteNonQuery() As Integer
-            Return Connection.Comando(CommandText, Parameters.Valores).ExecuteNonQuery()
+            Using Comando As SqliteCommand = Connection.Comando(CommandText, Parameters.Valores)
+                Return Comando.ExecuteNonQuery()
+            End Using
         End Function
 
         Public Function ExecuteReader() As OleDbDataReader
@@ -72,10 +75,12 @@ Namespace Global.System.Data.OleDb
     End Class
 
     Public Class OleDbDataReader
+        Private ReadOnly Comando As SqliteCommand
         Private ReadOnly Lector As SqliteDataReader
 
-        Friend Sub New(ByVal Lector As SqliteDataReader)
-            Me.Lector = Lector
+        Friend Sub New(ByVal Comando As SqliteCommand)
+            Me.Comando = Comando
+            Lector = Comando.ExecuteReader()
         End Sub
 
         Public Function Read() As Boolean
@@ -96,6 +101,7 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Close()
             Lector.Close()
+            Comando.Dispose()
         End Sub
     End Class
 

@@ -25,7 +25,7 @@ Public MustInherit Class Entorno
         For Each Archivo As String In {Almacen, Almacen & "-wal", Almacen & "-shm"}
             File.Delete(Archivo)
         Next
-        Using Base As New SqliteConnection("Data Source=" & Almacen)
+        Using Base As New SqliteConnection("Data Source=" & Almacen & ";Journal Mode=WAL")
             Base.Open()
             Using Cmd As New SqliteCommand(File.ReadAllText(Raiz("db/local.sql")), Base)
                 Cmd.ExecuteNonQuery()
@@ -44,6 +44,9 @@ Public MustInherit Class Entorno
         Next
         Reloj.Dispose()
         CnAcc.Close()
+        ACn.Close()
+        Cn.Close()
+        CnMsql.Close()
     End Sub
 
     Private Sub Reloj_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Reloj.Tick
@@ -64,7 +67,7 @@ Public MustInherit Class Entorno
     End Function
 
     Protected Shared Function Local(ByVal Sql As String) As Object
-        Using Base As New SqliteConnection("Data Source=" & Almacen)
+        Using Base As New SqliteConnection("Data Source=" & Almacen & ";Journal Mode=WAL")
             Base.Open()
             Using Cmd As New SqliteCommand(Sql, Base)
                 Return Cmd.ExecuteScalar()
