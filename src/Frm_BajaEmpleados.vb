@@ -36,7 +36,7 @@ Public Class Frm_BajaEmpleados
         Me.TextBox2.Text = ""
         If Trim(TextBox1.Text) = "" Then Exit Sub
         CnAcc.Open()
-        CmdAcc.CommandText = "SELECT AS_Nombre,AS_Paterno,AS_Materno,AS_Id FROM AS_Empleados WHERE AS_Cve_Emp='" & Replace(Me.TextBox1.Text, "'", "''") & "' AND AS_Status=1;"
+        CmdAcc.CommandText = "SELECT AS_Nombre,AS_Paterno,AS_Materno,AS_Id FROM AS_Empleados WHERE AS_CveEmp='" & Replace(Me.TextBox1.Text, "'", "''") & "' AND AS_Status=1;"
         CmdAcc.Connection = CnAcc
         DrAcc = CmdAcc.ExecuteReader()
         Do While DrAcc.Read()

@@ -81,7 +81,7 @@ Public Class Frm_ImportarTrabajador
             ARs.Fields("AS_Paterno").Value = Dr("DQAPaterno")
             ARs.Fields("AS_Materno").Value = Dr("DQAmaterno")
             ARs.Fields("AS_CveEmp").Value = Dr("DQClaveEmp")
-            ARs.Fields("AS_TipoEmpleado").Value = Dr("DQId_TipoPago")
+            ARs.Fields("AS_TipoEmpleado").Value = Dr("DQTipo_Empleado")
             ' ToString stores an empty string where a fingerprint column is null.
             ARs.Fields("AS_Huella1").Value = Dr("NSH_Huella1").ToString
             ARs.Fields("AS_Huella2").Value = Dr("NSH_Huella2").ToString

@@ -56,7 +56,7 @@ Public Class Frm_Incapacidades
 
         If Existe = 1 Then
             MsgBox("El empleado registrado, ya cuenta con una incapacidad asignada,verifique", MsgBoxStyle.Information, Letrero)
-            Funciones.Enfoca(Me.TextBox1.Text)
+            Funciones.Enfoca(Me.TextBox1)
             Exit Sub
         End If
 

@@ -53,6 +53,7 @@ Public Class Frm_SolicitudPago
                 ' becomes "2024-03-05 00:00:00" and matches only rows stored at midnight.
                 Cmd.Parameters.AddWithValue("@Fecha", Fecha1.ToString("yyyy-MM-dd HH:mm:ss"))
                 Cn.Open()
+                Cmd.Connection = Cn
                 Dr = Cmd.ExecuteReader
                 ' Any returned row counts as a duplicate.
                 Do While Dr.Read
@@ -65,7 +66,23 @@ Public Class Frm_SolicitudPago
                     TextBox1.Focus()
                     Exit Sub
                 End If
+
+                ' The request is recorded with the same values the duplicate check used.
+                Cmd.CommandText = "INSERT INTO NS_SolicitudPago(NS_Empleado,NSFecReg)VALUES(@Empleado,@Fecha)"
+                Cn.Open()
+                Cmd.ExecuteNonQuery()
+                Cn.Close()
+                Cmd.Parameters.Clear()
+                MsgBox("Se ha registrado la solicitud de pago correctamente", MsgBoxStyle.Information, Letrero)
+                TextBox1.Text = ""
+                TextBox2.Text = ""
+                Txt_IdEmpleado.Text = ""
+                M1.Text = ""
             End If
         End If
+    End Sub
+
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
+        Me.Close()
     End Sub
 End Class
