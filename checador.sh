@@ -27,7 +27,7 @@ trap terminar EXIT
 
 case "${1:-}" in
 test)
-    xvfb-run -a -s "-screen 0 1024x768x24 -noreset" \
+    DOTNET_CLI_UI_LANGUAGE=en xvfb-run -a -s "-screen 0 1024x768x24 -noreset" \
         dotnet test tests/ChecadorLocal082024.Tests/ChecadorLocal082024.Tests.vbproj
     ;;
 start)

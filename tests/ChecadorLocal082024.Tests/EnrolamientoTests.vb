@@ -53,7 +53,8 @@ Public Class EnrolamientoTests
         For I = 0 To 9
             Assert.Equal(Color.BlueViolet, Dedos(I).BackColor)
             Poner(I + 1, 4)
-            Esperar(Function() Dedos(I).BackColor = Color.Green)
+            Dim Boton = Dedos(I)
+            Esperar(Function() Boton.BackColor = Color.Green)
         Next
         F.TextBox1.Text = "Maria"
         F.TextBox2.Text = "Diaz"
