@@ -16,7 +16,6 @@ Namespace Global.DPUruNet
         Public Enum ResultCode
             DP_SUCCESS = 0
             DP_DEVICE_FAILURE = 1
-            DP_INVALID_PARAMETER = 2
             DP_ENROLLMENT_NOT_SAME_FINGER = 96076080
         End Enum
 
@@ -132,7 +131,6 @@ Namespace Global.DPUruNet
     Public Class Comparison
         ' The indexes of the candidates (Nothing skipped) that match the probe, at most Cuantos.
         Public Shared Function Identify(ByVal Sonda As Fmd, ByVal Vista As Integer, ByVal Candidatos As IEnumerable(Of Fmd), ByVal Umbral As Integer, ByVal Cuantos As Integer) As IdentifyResult
-            If Sonda Is Nothing Then Return New IdentifyResult With {.ResultCode = Constants.ResultCode.DP_INVALID_PARAMETER, .Indexes = {}}
             Dim Encontrados = Candidatos.Select(Function(C, I) New With {C, I}).Where(Function(P) P.C IsNot Nothing AndAlso Sonda.Disimilitud(P.C) < Umbral)
             Return New IdentifyResult With {.Indexes = Encontrados.Take(Cuantos).Select(Function(P) New Integer() {P.I, 0}).ToArray()}
         End Function

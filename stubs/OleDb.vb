@@ -84,7 +84,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Function Read() As Boolean
-            Return Not Lector.IsClosed AndAlso Lector.Read()
+            Return Lector.Read()
         End Function
 
         Default Public ReadOnly Property Item(ByVal Nombre As String) As Object
