@@ -21,8 +21,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Sub Close()
-            If Lector IsNot Nothing Then Lector.Close()
-            Lector = Nothing
+            CierraLector()
             If Base IsNot Nothing Then Base.Dispose()
             Base = Nothing
         End Sub
@@ -30,8 +29,7 @@ Namespace Global.System.Data.OleDb
         ' One command over this connection: Jet SQL turned into SQLite's, values bound by position.
         Friend Function Comando(ByVal Sql As String, ByVal Valores As List(Of Object)) As SqliteCommand
             If Base Is Nothing Then Throw New InvalidOperationException("ExecuteReader requires an open and available Connection. The connection's current state is closed.")
-            If Lector IsNot Nothing Then Lector.Close()
-            Lector = Nothing
+            CierraLector()
             Dim Cmd As SqliteCommand = Base.CreateCommand()
             Cmd.CommandText = Jet.ASqlite(Sql)
             For Each Valor As Object In Valores
@@ -39,6 +37,12 @@ Namespace Global.System.Data.OleDb
             Next
             Return Cmd
         End Function
+
+        ' The reader last handed out ends when the connection closes or runs another command.
+        Private Sub CierraLector()
+            If Lector IsNot Nothing Then Lector.Close()
+            Lector = Nothing
+        End Sub
 
         Friend Function Abre(ByVal Cmd As SqliteCommand) As OleDbDataReader
             Lector = New OleDbDataReader(Cmd)
