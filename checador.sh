@@ -8,6 +8,7 @@ cd "$(dirname "$0")"
 raiz=$(pwd)
 
 export DEBIAN_FRONTEND=noninteractive LANG=es_MX.UTF-8
+pantalla="-screen 0 1024x768x24 -noreset"
 paquetes="mono-devel libmono-system-windows-forms4.0-cil libmono-sqlite4.0-cil libmono-system-xml-linq4.0-cil
     libmono-system-runtime-serialization4.0-cil libmono-system-management4.0-cil sqlite3 xvfb xauth mariadb-server"
 if ! dpkg -s $paquetes >/dev/null 2>&1; then
@@ -27,7 +28,7 @@ trap terminar EXIT
 
 case "${1:-}" in
 test)
-    DOTNET_CLI_UI_LANGUAGE=en xvfb-run -a -s "-screen 0 1024x768x24 -noreset" \
+    DOTNET_CLI_UI_LANGUAGE=en xvfb-run -a -s "$pantalla" \
         dotnet test tests/ChecadorLocal082024.Tests/ChecadorLocal082024.Tests.vbproj
     ;;
 start)
@@ -38,7 +39,7 @@ start)
     if [ -n "${DISPLAY:-}" ]; then
         mono ChecadorLocal082024.exe
     else
-        xvfb-run -a -s "-screen 0 1024x768x24 -noreset" mono ChecadorLocal082024.exe
+        xvfb-run -a -s "$pantalla" mono ChecadorLocal082024.exe
     fi
     ;;
 *)
