@@ -773,6 +773,7 @@ Public Class Frm_TrabajadoresAlta
 
                     If Validar_Existente(Indice) = 1 Then
                         Templates(Indice) = Nothing
+                        PreEnrolar.Clear()
                         Exit Sub
                     End If
 

@@ -108,5 +108,7 @@ Public Class EnrolamientoTests
         Esperar(Function() Mensajes.Contains("El dedo ingresado pertenece a E9 ANA"))
         Assert.Equal(Color.BlueViolet, F.Btn_1.BackColor)
         Assert.Equal("4", F.Label1.Text)
+        Poner(6, 4)
+        Esperar(Function() F.Btn_1.BackColor = Color.Green)
     End Sub
 End Class
