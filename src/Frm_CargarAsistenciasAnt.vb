@@ -84,7 +84,7 @@ Public Class Frm_CargarAsistenciasAnt
                 strflds2 = "NS_HoraEntrada='" & horareloj.ToString("HH:mm:ss") & "',"
             End If
             'PUNTUAL
-            If horareloj > FechaEntrada Then
+            If horareloj.TimeOfDay > FechaEntrada.TimeOfDay Then
                 puntual = 1
             Else
                 puntual = 0

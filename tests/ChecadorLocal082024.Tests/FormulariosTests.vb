@@ -124,7 +124,7 @@ Public Class FormulariosTests
     Sub CargaLasAsistenciasDelRangoConLaContrasenaDeLaTienda()
         For Each Dias In {10, 3, 1}
             Dim Dia = Today.AddDays(-Dias)
-            Local("INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_Entr,ASR_Salida)VALUES(4,'" & Dia.ToString("yyyy-MM-dd 00:00:00") & "','" & Dia.ToString("yyyy-MM-dd 09:00:00") & "','" & Dia.ToString("yyyy-MM-dd 18:00:00") & "')")
+            Local("INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_Entr,ASR_Salida)VALUES(4,'" & Dia.ToString("yyyy-MM-dd 00:00:00") & "','" & Dia.AddMinutes(If(Dias = 1, 460, 540)).ToString("yyyy-MM-dd HH:mm:ss") & "','" & Dia.ToString("yyyy-MM-dd 18:00:00") & "')")
             Central("INSERT INTO NS_Registros(NSR_IdTrab,NS_FecReg)VALUES(4,@p0)", Dia)
         Next
         Local("INSERT INTO AS_HorariosTrab VALUES(4," & Weekday(Today.AddDays(-3), vbMonday) & ",'07:15:00')")
@@ -139,5 +139,6 @@ Public Class FormulariosTests
         Assert.Equal({"Contraseña incorrecta,verifique", "se ha cargado la informacion"}, Mensajes)
         Assert.Equal("07:15:00,08:00:00", Central("SELECT group_concat(NS_HoraEntrada ORDER BY NS_FecReg) FROM NS_Registros WHERE NS_Asistencia=1 AND NS_TiendaRegistro=1 AND HOUR(NS_Salida)=18"))
         Assert.Equal(DBNull.Value, Central("SELECT NS_Salida FROM NS_Registros WHERE NS_FecReg=@p0", Today.AddDays(-10)))
+        Assert.Equal("0,1", Central("SELECT group_concat(NS_Puntual ORDER BY NS_FecReg) FROM NS_Registros WHERE NS_Asistencia=1"))
     End Sub
 End Class
