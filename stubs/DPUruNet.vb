@@ -1,7 +1,8 @@
 ' Stand-in for the fingerprint reader's SDK (namespace DPUruNet), a device this machine does not
 ' have. Only the members this program calls. One simulated reader: a finger is put on it by
 ' dropping a PNG image into the folder Lector of the working directory; after CaptureAsync each file
-' found there is taken once (read as 8-bit grey, then removed) and handed to On_Captured through the
+' found there is taken once it reads as a whole image (read as 8-bit grey, then removed; one still being
+' written stays for the next look) and handed to On_Captured through the
 ' SynchronizationContext current when CaptureAsync was called. The features of a capture are its
 ' image reduced to a 16 x 16 grid of mean grey levels, so the same image always gives the same Fmd;
 ' two Fmds match when their dissimilarity is under the caller's threshold.
@@ -178,7 +179,12 @@ Namespace Global.DPUruNet
             While Capturando
                 For Each Archivo As String In Directory.GetFiles("Lector", "*.png").OrderBy(Function(A) A)
                     If Not Capturando Then Exit While
-                    Dim Resultado As CaptureResult = Capturar(Archivo)
+                    Dim Resultado As CaptureResult
+                    Try
+                        Resultado = Capturar(Archivo)
+                    Catch Incompleta As ArgumentException
+                        Continue For
+                    End Try
                     If Contexto Is Nothing Then
                         RaiseEvent On_Captured(Resultado)
                     Else
