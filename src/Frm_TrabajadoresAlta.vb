@@ -32,8 +32,8 @@ Public Class Frm_TrabajadoresAlta
         InicializaDedos()
         Dim result As DPUruNet.Constants.ResultCode
         result = DPUruNet.Constants.ResultCode.DP_DEVICE_FAILURE
-        ' OnCaptured writes to controls directly from the capture callback. With this check off,
-        ' WinForms does not throw when such writes come from a thread other than the UI thread.
+        ' OnCaptured moves each capture onto the UI thread before it writes to controls. With this
+        ' check off, WinForms does not throw when a control is written from another thread.
         CheckForIllegalCrossThreadCalls = False
 
         PreEnrolar = New List(Of Fmd)()
@@ -48,8 +48,12 @@ Public Class Frm_TrabajadoresAlta
         Next
         ' Cooperative priority shares the reader with other clients instead of taking it
         ' exclusively.
-        Globales.LectAct.Open(DPUruNet.Constants.CapturePriority.DP_PRIORITY_COOPERATIVE)
-        Globales.StartCaptureAsync(AddressOf Me.OnCaptured)
+        If Globales.LectAct Is Nothing Then
+            MsgBox("No se encontro el lector de huellas", MsgBoxStyle.Information, Letrero)
+        Else
+            Globales.LectAct.Open(DPUruNet.Constants.CapturePriority.DP_PRIORITY_COOPERATIVE)
+            Globales.StartCaptureAsync(AddressOf Me.OnCaptured)
+        End If
         ' Scans are ignored until a finger button sets Indice.
         Indice = -1
         ComboBox1.Items.Clear()
@@ -83,13 +87,13 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_1.Click
-        ' Indice changes on every click, whatever the color. The next capture goes to this finger
-        ' even if it is already Green or the deletion is declined.
-        Indice = 0
+        ' Indice changes only when a White finger becomes the selected one, so the next capture
+        ' goes to the finger shown selected, also after a Green one's deletion is declined.
         ' Button colors carry the state. White means not captured, BlueViolet means selected for
         ' the next scan, and Green means captured. Only a White button becomes the selected one; a
         ' Green one offers to delete its print.
         If Btn_1.BackColor = Color.White Then
+            Indice = 0
             If Btn_2.BackColor = Color.BlueViolet Then
                 Btn_2.BackColor = Color.White
             End If
@@ -140,8 +144,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_2.Click
-        Indice = 1
         If Btn_2.BackColor = Color.White Then
+            Indice = 1
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -190,8 +194,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_3.Click
-        Indice = 2
         If Btn_3.BackColor = Color.White Then
+            Indice = 2
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -239,8 +243,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_4.Click
-        Indice = 3
         If Btn_4.BackColor = Color.White Then
+            Indice = 3
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -291,8 +295,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_5.Click
-        Indice = 4
         If Btn_5.BackColor = Color.White Then
+            Indice = 4
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -344,8 +348,8 @@ Public Class Frm_TrabajadoresAlta
 
 
     Private Sub Btn_6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_6.Click
-        Indice = 5
         If Btn_6.BackColor = Color.White Then
+            Indice = 5
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -397,8 +401,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_7.Click
-        Indice = 6
         If Btn_7.BackColor = Color.White Then
+            Indice = 6
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -449,8 +453,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_8.Click
-        Indice = 7
         If Btn_8.BackColor = Color.White Then
+            Indice = 7
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -502,8 +506,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_9.Click
-        Indice = 8
         If Btn_9.BackColor = Color.White Then
+            Indice = 8
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -555,8 +559,8 @@ Public Class Frm_TrabajadoresAlta
     End Sub
 
     Private Sub Btn_10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_10.Click
-        Indice = 9
         If Btn_10.BackColor = Color.White Then
+            Indice = 9
             If Btn_1.BackColor = Color.BlueViolet Then
                 Btn_1.BackColor = Color.White
             End If
@@ -668,7 +672,7 @@ Public Class Frm_TrabajadoresAlta
     ''' <summary>
     ''' Returns False only when the result code is success, Data is Nothing and the quality is
     ''' DP_QUALITY_CANCELED. Every other problem throws; OnCaptured's Catch then shows the message
-    ''' and clears PreEnrolar.
+    ''' and starts the finger's samples over.
     ''' </summary>
     Public Function CheckCaptureResult(ByVal captureResult As CaptureResult) As Boolean
         If (captureResult.Data Is Nothing) = True Or captureResult.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
@@ -686,10 +690,15 @@ Public Class Frm_TrabajadoresAlta
     End Function
 
     ''' <summary>
-    ''' Capture callback handed to Globales.StartCaptureAsync in Load. It writes to labels, buttons
-    ''' and PictureBox1 directly, and it moves the enrollment to the next finger.
+    ''' Capture callback handed to Globales.StartCaptureAsync in Load. The reader calls it on its
+    ''' own thread, so it first hands the capture to the UI thread; there it writes to labels,
+    ''' buttons and PictureBox1, and it moves the enrollment to the next finger.
     ''' </summary>
     Public Sub OnCaptured(ByVal captureResult As CaptureResult)
+        If InvokeRequired Then
+            Invoke(New Reader.CaptureCallback(AddressOf OnCaptured), captureResult)
+            Exit Sub
+        End If
         ' Indice is -1 until a finger button sets it. Captures before that are rejected with a
         ' message.
         If Indice = -1 Then
@@ -703,7 +712,7 @@ Public Class Frm_TrabajadoresAlta
             End If
 
             ' Contar counts samples for the finger being enrolled. It goes back to 0 after a
-            ' completed enrollment or the failure handled below.
+            ' completed enrollment, the failure handled below or an error caught at the end.
             Contar = Contar + 1
 
             ' Extract feature set from fingerprint
@@ -732,7 +741,7 @@ Public Class Frm_TrabajadoresAlta
             If Contar >= 4 Then
 
                 Dim resultsEnroll As DataResult(Of Fmd) = DPUruNet.Enrollment.CreateEnrollmentFmd(Constants.Formats.Fmd.ANSI, PreEnrolar)
-                If resultsExtrac.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
+                If resultsEnroll.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
                     Console.WriteLine("no funciona")
                 Else
                     PreEnrolar.Add(resultsExtrac.Data)
@@ -778,6 +787,7 @@ Public Class Frm_TrabajadoresAlta
                     End If
 
                     If Label18.Text > 0 Then
+                        Templates(Indice) = Nothing
                         Label20.Text = ""
                         Label1.Text = "La huella ingresada ya esta registrada en otro dedo,verifique"
                     Else
@@ -870,6 +880,7 @@ Public Class Frm_TrabajadoresAlta
 
             MsgBox(ex.Message.ToString)
             PreEnrolar.Clear()
+            Contar = 0
         End Try
     End Sub
     Public Sub CancelCaptureAndCloseReader(ByVal OnCaptured As Reader.CaptureCallback)
@@ -911,11 +922,14 @@ Public Class Frm_TrabajadoresAlta
         FileOpen.Filter = "Archivo JPG|*.jpg"
         ' Image.FromFile keeps the file open for as long as the image lives. Cancelling the dialog
         ' clears any photo chosen before.
+        Dim Anterior As Image = PictureBox2.Image
         If FileOpen.ShowDialog = Windows.Forms.DialogResult.OK Then
             PictureBox2.Image = Image.FromFile(FileOpen.FileName)
         Else
             PictureBox2.Image = Nothing
         End If
+        ' The photo shown before is released, and with it its file.
+        If Anterior IsNot Nothing Then Anterior.Dispose()
     End Sub
 
 
@@ -1020,8 +1034,10 @@ Public Class Frm_TrabajadoresAlta
 
         End If
         Dim Ident As Long
-        ' Ident is -1 when the stored procedure call failed, and it is passed on as is.
+        ' Ident is -1 when the stored procedure call failed; its message is shown and the form
+        ' keeps the data for another try.
         Ident = Id_Empleado()
+        If Ident = -1 Then Exit Sub
         Agregar(Ident)
         Limpiar_Campos()
         MsgBox("Se ha registrado el empleado con clave" + Ident.ToString())
@@ -1040,9 +1056,8 @@ Public Class Frm_TrabajadoresAlta
         ' dialog.
         PictureBox2.Image.Save(ByteStr, PictureBox2.Image.RawFormat)
         Id_Empleado = 0
-        ' GetBuffer returns the stream's internal array, which can be longer than ByteStr.Length.
-        ' All of it is sent as ImagenEnBytes.
-        Foto = ByteStr.GetBuffer()
+        ' ToArray copies only the ByteStr.Length bytes written, which are sent as ImagenEnBytes.
+        Foto = ByteStr.ToArray()
         ' Cmd is shared, so the command type is set to stored procedure here and set back to Text
         ' at the end, after a failure too.
         Cmd.CommandType = CommandType.StoredProcedure
@@ -1146,8 +1161,8 @@ Public Class Frm_TrabajadoresAlta
 
     ''' <summary>
     ''' Returns 1 when a captured print matches a print of an active employee in AS_Empleados;
-    ''' before returning, it clears Templates(Indice) and resets the counter label. Otherwise it
-    ''' returns 0.
+    ''' before returning, it clears Templates(Indice) and resets the counter label. It also returns 1
+    ''' when the check fails with an error, after showing it. Otherwise it returns 0.
     ''' </summary>
     Private Function Validar_Existente(ByVal IdDedito As Integer) As Integer
         Dim nombre As String
@@ -1173,6 +1188,8 @@ Public Class Frm_TrabajadoresAlta
                 ' Columns AS_Huella1 to AS_Huella10 must hold Fmd XML as written by
                 ' Fmd.SerializeXml, since each is read back with DeserializeXml.
                 For i = 1 To 10
+                    ' A finger slot stored empty has no print to compare.
+                    If DrAcc.Item("AS_Huella" & i).ToString = "" Then Continue For
                     Templates1 = Nothing
                     Templates1 = Fmd.DeserializeXml(DrAcc.Item("AS_Huella" & i).ToString)
                     Verificacion = Nothing
@@ -1200,6 +1217,8 @@ Public Class Frm_TrabajadoresAlta
         Catch ex As Exception
             CnAcc.Close()
             MsgBox(Err.Number & " " & Err.Description)
+            ' A check that could not run refuses the print rather than pass it.
+            Indetificado = 1
         End Try
         Return Indetificado
     End Function

@@ -52,6 +52,12 @@ Public Class EnrolamientoTests
         Dim Dedos = {F.Btn_1, F.Btn_2, F.Btn_3, F.Btn_4, F.Btn_5, F.Btn_6, F.Btn_7, F.Btn_8, F.Btn_9, F.Btn_10}
         For I = 0 To 9
             Assert.Equal(Color.BlueViolet, Dedos(I).BackColor)
+            If I = 1 Then
+                ' Declining to delete an enrolled finger leaves the next scans to the selected one.
+                Respuesta = DialogResult.No
+                F.Btn_1.PerformClick()
+                Respuesta = DialogResult.Yes
+            End If
             Poner(I + 1, 4)
             Dim Boton = Dedos(I)
             Esperar(Function() Boton.BackColor = Color.Green)
@@ -59,7 +65,8 @@ Public Class EnrolamientoTests
         F.TextBox1.Text = "Maria"
         F.TextBox2.Text = "Diaz"
         F.TextBox3.Text = "Soto"
-        F.TextBox5.Text = "DISM900101MDFZTR01"
+        ' A CURP one letter too long is refused by the server: nothing is saved and the form keeps its data.
+        F.TextBox5.Text = "DISM900101MDFZTR01X"
         F.ComboBox1.SelectedIndex = 1
         F.C1.SelectedIndex = 0
         Using Foto As New Bitmap(8, 8)
@@ -67,9 +74,15 @@ Public Class EnrolamientoTests
         End Using
         F.PictureBox2.Image = Image.FromFile("foto.jpg")
         F.Button13.PerformClick()
+        Assert.Equal(0L, Central("SELECT COUNT(*) FROM NS_Empleados"))
+        Assert.Equal("Maria", F.TextBox1.Text)
+        F.TextBox5.Text = "DISM900101MDFZTR01"
+        F.Button13.PerformClick()
 
         Dim Id = CInt(Central("SELECT DQId_Empleado FROM NS_Empleados WHERE DQNombre='MARIA' AND DQAPaterno='DIAZ' AND DQClaveEmp=DQId_Empleado AND DQTipo_Empleado=1 AND DQId_TipoPago=1 AND DQStatus=1"))
-        Assert.Equal({"Se ha registrado el empleado con clave" & Id}, Mensajes)
+        Assert.Equal("¿DESEA ELIMINAR LA HUELLA DEL DEDO MEÑIQUE IZQUIERDO?", Mensajes(0))
+        Assert.Contains("Data too long for column 'CURP'", Mensajes(1))
+        Assert.Equal({"Se ha registrado el empleado con clave" & Id}, Mensajes.Skip(2))
         Assert.Equal(Huella(10), Central("SELECT NSH_Huella10 FROM NS_Huellas WHERE NSH_IdEmpleado=@p0", Id))
         Assert.Equal(Huella(1), Local("SELECT AS_Huella1 FROM AS_Empleados WHERE AS_Status=1 AND AS_CveEmp='" & Id & "' AND AS_Id=" & Id))
         Assert.True(File.Exists("C:\Empleados\" & Id & ".jpg"))
@@ -91,6 +104,11 @@ Public Class EnrolamientoTests
         Poner(1, 4)
         Esperar(Function() F.Label1.Text = "La huella ingresada ya esta registrada en otro dedo,verifique")
         Assert.Equal(Color.BlueViolet, F.Btn_2.BackColor)
+        ' The refused print is not kept: once the first finger is deleted, it enrols there again.
+        F.Btn_1.PerformClick()
+        F.Btn_1.PerformClick()
+        Poner(1, 4)
+        Esperar(Function() F.Btn_1.BackColor = Color.Green)
 
         F.Close()
         F = Proyecto.Forms.Frm_TrabajadoresAlta
