@@ -60,14 +60,18 @@ Public Class Frm_Depurar
 
                 ARs.Update()
 
-                ' The employee row is already saved at this point. If DQImagen is DBNull, this
-                ' cast throws, and that employee has no photo on disk.
-                Dim Bytes As Byte() = DirectCast(Dr("DQImagen"), Byte())
-                Dim Foto As System.Drawing.Image
-                Dim MemoryStreams As New IO.MemoryStream(Bytes)
-                Foto = System.Drawing.Image.FromStream(MemoryStreams)
-                ' The employee id names the file, so a reload overwrites the earlier photo.
-                Foto.Save("C:\Empleados\" & Dr("DQId_Empleado").ToString() & ".jpg")
+                ' The employee row is already saved at this point. An employee with no photo on
+                ' the server (DQImagen DBNull) gets none on disk.
+                If Not IsDBNull(Dr("DQImagen")) Then
+                    Dim Bytes As Byte() = DirectCast(Dr("DQImagen"), Byte())
+                    Dim Foto As System.Drawing.Image
+                    Dim MemoryStreams As New IO.MemoryStream(Bytes)
+                    Foto = System.Drawing.Image.FromStream(MemoryStreams)
+                    ' The employee id names the file, so a reload overwrites the earlier photo.
+                    Foto.Save("C:\Empleados\" & Dr("DQId_Empleado").ToString() & ".jpg")
+                    Foto.Dispose()
+                    MemoryStreams.Dispose()
+                End If
                 ACn.Close()
             End While
             CnMsql.Close()

@@ -64,55 +64,62 @@ Public Class Frm_ImportarTrabajador
         End If
 
         CnMsql.Open()
-        ' The inner join means an employee with no fingerprint row inserts nothing here. One local
-        ' row is added for each joined row read.
-        Cmd.CommandText = "SELECT * FROM NS_Empleados INNER JOIN NS_Huellas on NS_Huellas.NSH_IdEmpleado=NS_Empleados.DQId_Empleado  WHERE DQId_Empleado=@IdEmpleado"
-        Cmd.Parameters.Clear()
-        Cmd.Parameters.AddWithValue("@IdEmpleado", TextBox3.Text)
-        Cmd.Connection = CnMsql
-        Dr = Cmd.ExecuteReader
-        While Dr.Read
+        Try
+            ' The inner join means an employee with no fingerprint row inserts nothing here. One local
+            ' row is added for each joined row read.
+            Cmd.CommandText = "SELECT * FROM NS_Empleados INNER JOIN NS_Huellas on NS_Huellas.NSH_IdEmpleado=NS_Empleados.DQId_Empleado  WHERE DQId_Empleado=@IdEmpleado"
+            Cmd.Parameters.Clear()
+            Cmd.Parameters.AddWithValue("@IdEmpleado", TextBox3.Text)
+            Cmd.Connection = CnMsql
+            Dr = Cmd.ExecuteReader
+            While Dr.Read
 
-            ' AS_Id=-1 selects no existing row, so ARs only serves to append the new one.
-            Mysql("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
-            ARs.AddNew()
-            ARs.Fields("AS_Id").Value = Dr("DQId_Empleado")
-            ARs.Fields("AS_Nombre").Value = Dr("DQNombre")
-            ARs.Fields("AS_Paterno").Value = Dr("DQAPaterno")
-            ARs.Fields("AS_Materno").Value = Dr("DQAmaterno")
-            ARs.Fields("AS_CveEmp").Value = Dr("DQClaveEmp")
-            ARs.Fields("AS_TipoEmpleado").Value = Dr("DQTipo_Empleado")
-            ' ToString stores an empty string where a fingerprint column is null.
-            ARs.Fields("AS_Huella1").Value = Dr("NSH_Huella1").ToString
-            ARs.Fields("AS_Huella2").Value = Dr("NSH_Huella2").ToString
-            ARs.Fields("AS_Huella3").Value = Dr("NSH_Huella3").ToString
-            ARs.Fields("AS_Huella4").Value = Dr("NSH_Huella4").ToString
-            ARs.Fields("AS_Huella5").Value = Dr("NSH_Huella5").ToString
-            ARs.Fields("AS_Huella6").Value = Dr("NSH_Huella6").ToString
-            ARs.Fields("AS_Huella7").Value = Dr("NSH_Huella7").ToString
-            ARs.Fields("AS_Huella8").Value = Dr("NSH_Huella8").ToString
-            ARs.Fields("AS_Huella9").Value = Dr("NSH_Huella9").ToString
-            ARs.Fields("AS_Huella10").Value = Dr("NSH_Huella10").ToString
-            ARs.Fields("AS_Status").Value = 1
-            ARs.Fields("AS_Empresa").Value = NTienda
-            ARs.Update()
+                ' AS_Id=-1 selects no existing row, so ARs only serves to append the new one.
+                Mysql("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
+                ARs.AddNew()
+                ARs.Fields("AS_Id").Value = Dr("DQId_Empleado")
+                ARs.Fields("AS_Nombre").Value = Dr("DQNombre")
+                ARs.Fields("AS_Paterno").Value = Dr("DQAPaterno")
+                ARs.Fields("AS_Materno").Value = Dr("DQAmaterno")
+                ARs.Fields("AS_CveEmp").Value = Dr("DQClaveEmp")
+                ARs.Fields("AS_TipoEmpleado").Value = Dr("DQTipo_Empleado")
+                ' ToString stores an empty string where a fingerprint column is null.
+                ARs.Fields("AS_Huella1").Value = Dr("NSH_Huella1").ToString
+                ARs.Fields("AS_Huella2").Value = Dr("NSH_Huella2").ToString
+                ARs.Fields("AS_Huella3").Value = Dr("NSH_Huella3").ToString
+                ARs.Fields("AS_Huella4").Value = Dr("NSH_Huella4").ToString
+                ARs.Fields("AS_Huella5").Value = Dr("NSH_Huella5").ToString
+                ARs.Fields("AS_Huella6").Value = Dr("NSH_Huella6").ToString
+                ARs.Fields("AS_Huella7").Value = Dr("NSH_Huella7").ToString
+                ARs.Fields("AS_Huella8").Value = Dr("NSH_Huella8").ToString
+                ARs.Fields("AS_Huella9").Value = Dr("NSH_Huella9").ToString
+                ARs.Fields("AS_Huella10").Value = Dr("NSH_Huella10").ToString
+                ARs.Fields("AS_Status").Value = 1
+                ARs.Fields("AS_Empresa").Value = NTienda
+                ARs.Update()
+                ACn.Close()
 
-            ' This cast throws if DQImagen is null. The C:\Empleados folder must already exist,
-            ' and the file takes the server id as its name.
-            Dim Bytes() As Byte = CType(Dr("DQImagen"), Byte())
-            Dim Img As Image
+                ' An employee with no photo on the server gets none on disk. The C:\Empleados folder
+                ' must already exist, and the file takes the server id as its name.
+                If Not IsDBNull(Dr("DQImagen")) Then
+                    Dim Bytes() As Byte = CType(Dr("DQImagen"), Byte())
+                    Dim Img As Image
 
-            Dim ms As New System.IO.MemoryStream(Bytes)
-            Img = Image.FromStream(ms)
-            Img.Save("C:\Empleados\" & Dr("DQId_Empleado").ToString & ".jpg")
+                    Dim ms As New System.IO.MemoryStream(Bytes)
+                    Img = Image.FromStream(ms)
+                    Img.Save("C:\Empleados\" & Dr("DQId_Empleado").ToString & ".jpg")
+                    Img.Dispose()
+                    ms.Dispose()
+                End If
 
-            ACn.Close()
-            CnAcc.Close()
+                CnAcc.Close()
 
-        End While
+            End While
 
-        Cmd.Parameters.Clear()
-        CnMsql.Close()
+            Cmd.Parameters.Clear()
+        Finally
+            CnMsql.Close()
+        End Try
 
         CnMsql.Open()
         ' Schedule rows are copied under the server id, matching the AS_Id set above.

@@ -138,52 +138,60 @@ Module Globales
     Sub Agregar(ByVal Id As Long)
 
         CnMsql.Open()
-        Cmd.CommandText = "SELECT * FROM NS_Empleados INNER JOIN NS_Huellas on NSH_IdEmpleado=DQId_Empleado WHERE DQId_Empleado=" & Id & ";"
-        Cmd.Connection = CnMsql
-        Dr = Cmd.ExecuteReader
+        Try
+            Cmd.CommandText = "SELECT * FROM NS_Empleados INNER JOIN NS_Huellas on NSH_IdEmpleado=DQId_Empleado WHERE DQId_Empleado=" & Id & ";"
+            Cmd.Connection = CnMsql
+            Dr = Cmd.ExecuteReader
 
-        ' One AS_Empleados row is added per joined row. An employee with no NS_Huellas row is not
-        ' copied and gets no photo.
-        While Dr.Read
+            ' One AS_Empleados row is added per joined row. An employee with no NS_Huellas row is not
+            ' copied and gets no photo.
+            While Dr.Read
 
-            ' The AS_Id=-1 query returns no rows. It only opens an updatable recordset with the
-            ' table's columns so AddNew can add one.
-            Mysql("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
-            ARs.AddNew()
-            ARs.Fields("AS_Id").Value = Id
-            ARs.Fields("AS_Nombre").Value = Dr.Item("DQNombre")
-            ARs.Fields("AS_Paterno").Value = Dr.Item("DQAPaterno")
-            ARs.Fields("AS_Materno").Value = Dr.Item("DQAmaterno")
-            ARs.Fields("AS_CveEmp").Value = Dr.Item("DQClaveEmp")
-            ARs.Fields("AS_TipoEmpleado").Value = Dr.Item("DQTipo_Empleado")
-            ' ToString turns a null fingerprint column into an empty string, so unused finger
-            ' slots are stored as "".
-            ARs.Fields("AS_Huella1").Value = Dr.Item("NSH_Huella1").ToString
-            ARs.Fields("AS_Huella2").Value = Dr.Item("NSH_Huella2").ToString
-            ARs.Fields("AS_Huella3").Value = Dr.Item("NSH_Huella3").ToString
-            ARs.Fields("AS_Huella4").Value = Dr.Item("NSH_Huella4").ToString
-            ARs.Fields("AS_Huella5").Value = Dr.Item("NSH_Huella5").ToString
-            ARs.Fields("AS_Huella6").Value = Dr.Item("NSH_Huella6").ToString
-            ARs.Fields("AS_Huella7").Value = Dr.Item("NSH_Huella7").ToString
-            ARs.Fields("AS_Huella8").Value = Dr.Item("NSH_Huella8").ToString
-            ARs.Fields("AS_Huella9").Value = Dr.Item("NSH_Huella9").ToString
-            ARs.Fields("AS_Huella10").Value = Dr.Item("NSH_Huella10").ToString
-            ARs.Fields("AS_Status").Value = 1
-            ARs.Fields("AS_Empresa").Value = NTienda
-            ARs.Fields("AS_CURP").Value = Dr.Item("DQCurp").ToString
-            ARs.Update()
-            ' Mysql opens ACn on every call, so ACn is closed after each row.
-            ACn.Close()
+                ' The AS_Id=-1 query returns no rows. It only opens an updatable recordset with the
+                ' table's columns so AddNew can add one.
+                Mysql("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
+                ARs.AddNew()
+                ARs.Fields("AS_Id").Value = Id
+                ARs.Fields("AS_Nombre").Value = Dr.Item("DQNombre")
+                ARs.Fields("AS_Paterno").Value = Dr.Item("DQAPaterno")
+                ARs.Fields("AS_Materno").Value = Dr.Item("DQAmaterno")
+                ARs.Fields("AS_CveEmp").Value = Dr.Item("DQClaveEmp")
+                ARs.Fields("AS_TipoEmpleado").Value = Dr.Item("DQTipo_Empleado")
+                ' ToString turns a null fingerprint column into an empty string, so unused finger
+                ' slots are stored as "".
+                ARs.Fields("AS_Huella1").Value = Dr.Item("NSH_Huella1").ToString
+                ARs.Fields("AS_Huella2").Value = Dr.Item("NSH_Huella2").ToString
+                ARs.Fields("AS_Huella3").Value = Dr.Item("NSH_Huella3").ToString
+                ARs.Fields("AS_Huella4").Value = Dr.Item("NSH_Huella4").ToString
+                ARs.Fields("AS_Huella5").Value = Dr.Item("NSH_Huella5").ToString
+                ARs.Fields("AS_Huella6").Value = Dr.Item("NSH_Huella6").ToString
+                ARs.Fields("AS_Huella7").Value = Dr.Item("NSH_Huella7").ToString
+                ARs.Fields("AS_Huella8").Value = Dr.Item("NSH_Huella8").ToString
+                ARs.Fields("AS_Huella9").Value = Dr.Item("NSH_Huella9").ToString
+                ARs.Fields("AS_Huella10").Value = Dr.Item("NSH_Huella10").ToString
+                ARs.Fields("AS_Status").Value = 1
+                ARs.Fields("AS_Empresa").Value = NTienda
+                ARs.Fields("AS_CURP").Value = Dr.Item("DQCurp").ToString
+                ARs.Update()
+                ' Mysql opens ACn on every call, so ACn is closed after each row.
+                ACn.Close()
 
-            ' DQImagen must hold image bytes; a null here fails the cast. The save fails if
-            ' C:\Empleados does not exist.
-            Dim bytes As Byte() = Dr.Item("DQImagen")
-            Dim ms As New MemoryStream(bytes)
-            Dim Image1 As Image = Image.FromStream(ms)
-            Image1.Save("C:\Empleados\" & Id & ".jpg")
+                ' An employee with no photo on the server gets none on disk. The save fails if
+                ' C:\Empleados does not exist.
+                If Not IsDBNull(Dr.Item("DQImagen")) Then
+                    Dim bytes As Byte() = Dr.Item("DQImagen")
+                    Dim ms As New MemoryStream(bytes)
+                    Dim Image1 As Image = Image.FromStream(ms)
+                    Image1.Save("C:\Empleados\" & Id & ".jpg")
+                    Image1.Dispose()
+                    ms.Dispose()
+                End If
 
-        End While
-        CnMsql.Close()
+            End While
+        Finally
+            ' Closing the connection also ends its reader, whatever happened in the loop.
+            CnMsql.Close()
+        End Try
 
 
         ' Existing schedule rows are not removed first, so a second call for the same Id adds them
@@ -1068,10 +1076,12 @@ ns_Registro:
             ' conversion throw here, outside SP_CargaRegistro's Try.
             Valor = SP_CargaRegistro(DrAcc("ASR_IdEmp").ToString, Entrada, SComer, RComer, SComer1, RComer1, SPermiso, RPermiso, Salida, Format(CDate(DrAcc("ASR_Fecha").ToString), "yyyy-MM-dd"), DrAcc("ASR_Retardo").ToString)
 
-            ' Unlike CargaR_Registros, this marks the row as uploaded whatever SP_CargaRegistro
-            ' returns, so a row whose upload returned 0 is not sent again by this routine.
-            Mysql("UPDATE AS_Registros SET ASR_Subir=0,ASR_DiaActual=0 WHERE ASR_IdEmp=" & DrAcc("ASR_IdEmp").ToString & " AND ASR_Fecha=#" & Format(CDate(DrAcc("ASR_Fecha").ToString), "yyyy-MM-dd") & "#")
-            ACn.Close()
+            ' As in CargaR_Registros, only an Idd of 1 marks the row as uploaded, so a row whose
+            ' upload failed or returned 0 is sent again by the next run.
+            If Valor = 1 Then
+                Mysql("UPDATE AS_Registros SET ASR_Subir=0,ASR_DiaActual=0 WHERE ASR_IdEmp=" & DrAcc("ASR_IdEmp").ToString & " AND ASR_Fecha=#" & Format(CDate(DrAcc("ASR_Fecha").ToString), "yyyy-MM-dd") & "#")
+                ACn.Close()
+            End If
         End While
         CnAcc.Close()
 

@@ -34,6 +34,11 @@ Public Class CargasTests
         Registro(6, Today.AddDays(-1))
         Registro(5, Today)
         Central("INSERT INTO NS_Registros(NSR_IdTrab,NS_FecReg,NS_Entrada)VALUES(5,@p0,@p1)", Today.AddDays(-1), Today.AddDays(-1).AddHours(9))
+        ' With the server out of reach the row stays pending for the next run.
+        Cn.ConnectionString = CadConex.Replace("port=3306", "port=1")
+        CargaR_Anteriores()
+        Assert.Equal(3L, Local("SELECT SUM(ASR_Subir) FROM AS_Registros"))
+        Cn.ConnectionString = CadConex
         CargaR_Anteriores()
         Assert.Equal(Today.AddDays(-1).AddHours(8), Central("SELECT NS_Entrada FROM NS_Registros WHERE NSR_IdTrab=5 AND NS_FecReg=@p0", Today.AddDays(-1)))
         Assert.Equal(1L, Central("SELECT COUNT(*) FROM NS_Registros"))
@@ -45,6 +50,10 @@ Public Class CargasTests
     Sub AgregarCopiaAlEmpleadoConHuellasHorarioYFoto()
         Dim Id = EmpleadoCentral("C1", 3)
         File.Delete("C:\Empleados\" & Id & ".jpg")
+        Dim SinFoto = EmpleadoCentral("C2", 1)
+        Central("UPDATE NS_Empleados SET DQImagen=NULL WHERE DQId_Empleado=@p0", SinFoto)
+        Agregar(SinFoto)
+        Assert.Equal(2L, Local("SELECT COUNT(*) FROM AS_HorariosTrab WHERE ATH_IdEmpleado=" & SinFoto))
         Agregar(Id)
         Assert.Equal("C1|3|H1||1|1", Local("SELECT AS_CveEmp||'|'||AS_TipoEmpleado||'|'||AS_Huella1||'|'||AS_Huella2||'|'||AS_Status||'|'||AS_Empresa FROM AS_Empleados WHERE AS_Id=" & Id))
         Assert.Equal("1 09:00:00,2 10:00:00", Local("SELECT group_concat(ATH_NDia||' '||ATH_Horario) FROM AS_HorariosTrab WHERE ATH_IdEmpleado=" & Id))
