@@ -11,16 +11,22 @@ Public Class Frm_BajaEmpleados
             Mensaje = MsgBox("Realmente desea dar de baja a " & TextBox2.Text & "?", vbYesNo, Letrero)
             If Mensaje = vbNo Then Exit Sub
             CnAcc.Open()
-            CmdAcc.CommandText = "UPDATE  AS_Empleados SET AS_Status=0 WHERE AS_Id=" & TextBox3.Text & ";"
-            CmdAcc.Connection = CnAcc
-            CmdAcc.ExecuteNonQuery()
-            CnAcc.Close()
+            Try
+                CmdAcc.CommandText = "UPDATE  AS_Empleados SET AS_Status=0 WHERE AS_Id=" & TextBox3.Text & ";"
+                CmdAcc.Connection = CnAcc
+                CmdAcc.ExecuteNonQuery()
+            Finally
+                CnAcc.Close()
+            End Try
 
             CnMsql.Open()
-            Cmd.CommandText = "UPDATE  NS_Empleados SET DQStatus=0 WHERE DQId_Empleado=" & TextBox3.Text & ";"
-            Cmd.Connection = CnMsql
-            Cmd.ExecuteNonQuery()
-            CnMsql.Close()
+            Try
+                Cmd.CommandText = "UPDATE  NS_Empleados SET DQStatus=0 WHERE DQId_Empleado=" & TextBox3.Text & ";"
+                Cmd.Connection = CnMsql
+                Cmd.ExecuteNonQuery()
+            Finally
+                CnMsql.Close()
+            End Try
 
             Me.TextBox1.Text = ""
             Me.TextBox2.Text = ""
@@ -36,14 +42,17 @@ Public Class Frm_BajaEmpleados
         Me.TextBox2.Text = ""
         If Trim(TextBox1.Text) = "" Then Exit Sub
         CnAcc.Open()
-        CmdAcc.CommandText = "SELECT AS_Nombre,AS_Paterno,AS_Materno,AS_Id FROM AS_Empleados WHERE AS_CveEmp='" & Replace(Me.TextBox1.Text, "'", "''") & "' AND AS_Status=1;"
-        CmdAcc.Connection = CnAcc
-        DrAcc = CmdAcc.ExecuteReader()
-        Do While DrAcc.Read()
-            Me.TextBox2.Text = DrAcc.Item("AS_Nombre").ToString & " " & DrAcc.Item("AS_Paterno").ToString & " " & DrAcc.Item("AS_Materno").ToString
-            TextBox3.Text = DrAcc.Item("AS_Id").ToString
-        Loop
-        CnAcc.Close()
+        Try
+            CmdAcc.CommandText = "SELECT AS_Nombre,AS_Paterno,AS_Materno,AS_Id FROM AS_Empleados WHERE AS_CveEmp='" & Replace(Me.TextBox1.Text, "'", "''") & "' AND AS_Status=1;"
+            CmdAcc.Connection = CnAcc
+            DrAcc = CmdAcc.ExecuteReader()
+            Do While DrAcc.Read()
+                Me.TextBox2.Text = DrAcc.Item("AS_Nombre").ToString & " " & DrAcc.Item("AS_Paterno").ToString & " " & DrAcc.Item("AS_Materno").ToString
+                TextBox3.Text = DrAcc.Item("AS_Id").ToString
+            Loop
+        Finally
+            CnAcc.Close()
+        End Try
     End Sub
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Form_Actual = "BajaEmpleado"

@@ -30,84 +30,88 @@ Public Class Frm_CargarAsistenciasAnt
             Me.M1.Text = FecTemp
         End If
         CnAcc.Open()
-        CmdAcc.Connection = CnAcc
-        Dim horareloj As Date
-        Dim puntual As Integer
-        Dim FechaEntrada, FechaSComer, FechaRComer, FechaSPermiso, FechaRPermiso, FechaSalida As Date
-        Dim Strflds, strVflds, strflds1, strVflds1, strflds2, strVflds2, strVflds3 As String
-        Dim asistencia As Integer
-        Dim Fechatrab As Date
-        Dim FecI As Date, FecF As Date
-        FecI = CDate(M1.Text) : FecF = CDate(M2.Text)
-        With CmdAcc
-            ' Reads every local record from the start of the first day to 23:59:59 of the last.
-            ' HoraE is the employee's scheduled start for that weekday (Weekday with 2 counts
-            ' Monday as 1), or '08:00:00' when no schedule row exists.
-            .CommandText = "SELECT *, iif(isnull((SELECT ATH_Horario FROM AS_HorariosTrab WHERE ATH_IdEmpleado=ASR_IdEmp AND  ATH_NDia=Weekday(ASR_Fecha,2))),'08:00:00',(SELECT ATH_Horario FROM AS_HorariosTrab WHERE ATH_IdEmpleado=ASR_IdEmp AND  ATH_NDia=Weekday(ASR_Fecha,2))) AS HoraE" + " FROM AS_Registros" + " WHERE ASR_Fecha>=#" & Format(FecI, "yyyy/MM/dd") & " 00:00:00# AND ASR_Fecha<=#" & Format(FecF, "yyyy/MM/dd") & " 23:59:59#"
-        End With
-        DrAcc = CmdAcc.ExecuteReader
-        Do While DrAcc.Read
-            ' Reset per record so a time read for one employee is not carried into the next
-            ' update.
-            Strflds = "" : strflds1 = "" : strflds2 = "" : strVflds = "" : strVflds1 = "" : strVflds2 = "" : strVflds3 = ""
-            puntual = 0 : asistencia = 0
-            If Not IsDBNull(DrAcc.Item("ASR_Entr").ToString) And DrAcc.Item("ASR_Entr").ToString <> "" Then
-                FechaEntrada = CDate(DrAcc.Item("ASR_Entr").ToString)
-                ' MySQL datetime literal format.
-                Strflds = "NS_Entrada='" & FechaEntrada.ToString("yyyy-MM-dd HH:mm:ss") & "',"
-            End If
-            If Not IsDBNull(DrAcc.Item("ASR_SComer").ToString) And DrAcc.Item("ASR_SComer").ToString <> "" Then
-                FechaSComer = CDate(DrAcc.Item("ASR_SComer").ToString)
-                strflds1 = "NS_SComer='" & FechaSComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
-            End If
-            If Not IsDBNull(DrAcc.Item("ASR_RComer").ToString) And DrAcc.Item("ASR_RComer").ToString <> "" Then
-                FechaRComer = CDate(DrAcc.Item("ASR_RComer").ToString)
-                strVflds = "NS_RComer='" & FechaRComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
-            End If
-            If Not IsDBNull(DrAcc.Item("ASR_SPermiso").ToString) And DrAcc.Item("ASR_SPermiso").ToString <> "" Then
-                FechaSPermiso = CDate(DrAcc.Item("ASR_SPermiso").ToString)
-                strVflds1 = "NS_SPermiso='" & FechaSPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
-            End If
-            If Not IsDBNull(DrAcc.Item("ASR_RPermiso").ToString) And DrAcc.Item("ASR_RPermiso").ToString <> "" Then
-                FechaRPermiso = CDate(DrAcc.Item("ASR_RPermiso").ToString)
-                strVflds2 = "NS_RPermiso='" & FechaRPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
-            End If
-            If Not IsDBNull(DrAcc.Item("ASR_Salida").ToString) And DrAcc.Item("ASR_Salida").ToString <> "" Then
-                FechaSalida = CDate(DrAcc.Item("ASR_Salida").ToString)
-                strVflds3 = "NS_Salida='" & FechaSalida.ToString("yyyy-MM-dd HH:mm:ss") & "',"
-                ' Attendance counts only when an exit time was recorded.
-                asistencia = 1
-            End If
-            If Not IsDBNull(DrAcc.Item("HoraE").ToString) And DrAcc.Item("HoraE").ToString <> "" Then
-                horareloj = CDate(DrAcc.Item("HoraE").ToString)
-                ' Only the time of day is stored for the scheduled start.
-                strflds2 = "NS_HoraEntrada='" & horareloj.ToString("HH:mm:ss") & "',"
-            End If
-            'PUNTUAL
-            If horareloj.TimeOfDay > FechaEntrada.TimeOfDay Then
-                puntual = 1
-            Else
-                puntual = 0
-            End If
-            ' The central connection is opened and closed once per record while the Access reader
-            ' stays open.
-            CnMsql.Open()
-            Cmd.Connection = CnMsql
-            Fechatrab = CDate(DrAcc.Item("ASR_Fecha").ToString)
-            With Cmd
-                ' Only the times found in this row are written. Each fragment ends in a comma, so
-                ' the fixed store, punctuality and attendance fields always close the SET list. A
-                ' central row that doesn't match the worker and date is not created, only left
-                ' untouched.
-                .CommandText = "UPDATE NS_Registros SET " & Strflds & strflds1 & strVflds & strVflds1 & strVflds2 & strVflds3 & strflds2 & "NS_TiendaRegistro=" & NTienda & ",NS_Puntual=" & puntual & ",NS_Asistencia=" & asistencia & " WHERE NSR_IdTrab=@IdTrab AND NS_FecReg='" & Fechatrab.ToString("yyyy-MM-dd") & "'"
-                .Parameters.Clear()
-                .Parameters.AddWithValue("@IdTrab", DrAcc.Item("ASR_IdEmp").ToString)
-                .ExecuteNonQuery()
-                .Parameters.Clear()
+        Try
+            CmdAcc.Connection = CnAcc
+            Dim horareloj As Date
+            Dim puntual As Integer
+            Dim FechaEntrada, FechaSComer, FechaRComer, FechaSPermiso, FechaRPermiso, FechaSalida As Date
+            Dim Strflds, strVflds, strflds1, strVflds1, strflds2, strVflds2, strVflds3 As String
+            Dim asistencia As Integer
+            Dim Fechatrab As Date
+            Dim FecI As Date, FecF As Date
+            FecI = CDate(M1.Text) : FecF = CDate(M2.Text)
+            With CmdAcc
+                ' Reads every local record from the start of the first day to 23:59:59 of the last.
+                ' HoraE is the employee's scheduled start for that weekday (Weekday with 2 counts
+                ' Monday as 1), or '08:00:00' when no schedule row exists.
+                .CommandText = "SELECT *, iif(isnull((SELECT ATH_Horario FROM AS_HorariosTrab WHERE ATH_IdEmpleado=ASR_IdEmp AND  ATH_NDia=Weekday(ASR_Fecha,2))),'08:00:00',(SELECT ATH_Horario FROM AS_HorariosTrab WHERE ATH_IdEmpleado=ASR_IdEmp AND  ATH_NDia=Weekday(ASR_Fecha,2))) AS HoraE" + " FROM AS_Registros" + " WHERE ASR_Fecha>=#" & Format(FecI, "yyyy/MM/dd") & " 00:00:00# AND ASR_Fecha<=#" & Format(FecF, "yyyy/MM/dd") & " 23:59:59#"
             End With
+            DrAcc = CmdAcc.ExecuteReader
+            Do While DrAcc.Read
+                ' Reset per record so a time read for one employee is not carried into the next
+                ' update.
+                Strflds = "" : strflds1 = "" : strflds2 = "" : strVflds = "" : strVflds1 = "" : strVflds2 = "" : strVflds3 = ""
+                puntual = 0 : asistencia = 0
+                If Not IsDBNull(DrAcc.Item("ASR_Entr").ToString) And DrAcc.Item("ASR_Entr").ToString <> "" Then
+                    FechaEntrada = CDate(DrAcc.Item("ASR_Entr").ToString)
+                    ' MySQL datetime literal format.
+                    Strflds = "NS_Entrada='" & FechaEntrada.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                End If
+                If Not IsDBNull(DrAcc.Item("ASR_SComer").ToString) And DrAcc.Item("ASR_SComer").ToString <> "" Then
+                    FechaSComer = CDate(DrAcc.Item("ASR_SComer").ToString)
+                    strflds1 = "NS_SComer='" & FechaSComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                End If
+                If Not IsDBNull(DrAcc.Item("ASR_RComer").ToString) And DrAcc.Item("ASR_RComer").ToString <> "" Then
+                    FechaRComer = CDate(DrAcc.Item("ASR_RComer").ToString)
+                    strVflds = "NS_RComer='" & FechaRComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                End If
+                If Not IsDBNull(DrAcc.Item("ASR_SPermiso").ToString) And DrAcc.Item("ASR_SPermiso").ToString <> "" Then
+                    FechaSPermiso = CDate(DrAcc.Item("ASR_SPermiso").ToString)
+                    strVflds1 = "NS_SPermiso='" & FechaSPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                End If
+                If Not IsDBNull(DrAcc.Item("ASR_RPermiso").ToString) And DrAcc.Item("ASR_RPermiso").ToString <> "" Then
+                    FechaRPermiso = CDate(DrAcc.Item("ASR_RPermiso").ToString)
+                    strVflds2 = "NS_RPermiso='" & FechaRPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                End If
+                If Not IsDBNull(DrAcc.Item("ASR_Salida").ToString) And DrAcc.Item("ASR_Salida").ToString <> "" Then
+                    FechaSalida = CDate(DrAcc.Item("ASR_Salida").ToString)
+                    strVflds3 = "NS_Salida='" & FechaSalida.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                    ' Attendance counts only when an exit time was recorded.
+                    asistencia = 1
+                End If
+                If Not IsDBNull(DrAcc.Item("HoraE").ToString) And DrAcc.Item("HoraE").ToString <> "" Then
+                    horareloj = CDate(DrAcc.Item("HoraE").ToString)
+                    ' Only the time of day is stored for the scheduled start.
+                    strflds2 = "NS_HoraEntrada='" & horareloj.ToString("HH:mm:ss") & "',"
+                End If
+                'PUNTUAL: only a record with its own entry time can be punctual.
+                If Strflds <> "" AndAlso horareloj.TimeOfDay > FechaEntrada.TimeOfDay Then
+                    puntual = 1
+                Else
+                    puntual = 0
+                End If
+                ' The central connection is opened and closed once per record while the Access reader
+                ' stays open.
+                CnMsql.Open()
+                Cmd.Connection = CnMsql
+                Fechatrab = CDate(DrAcc.Item("ASR_Fecha").ToString)
+                With Cmd
+                    ' Only the times found in this row are written. Each fragment ends in a comma, so
+                    ' the fixed store, punctuality and attendance fields always close the SET list. A
+                    ' central row that doesn't match the worker and date is not created, only left
+                    ' untouched.
+                    .CommandText = "UPDATE NS_Registros SET " & Strflds & strflds1 & strVflds & strVflds1 & strVflds2 & strVflds3 & strflds2 & "NS_TiendaRegistro=" & NTienda & ",NS_Puntual=" & puntual & ",NS_Asistencia=" & asistencia & " WHERE NSR_IdTrab=@IdTrab AND NS_FecReg='" & Fechatrab.ToString("yyyy-MM-dd") & "'"
+                    .Parameters.Clear()
+                    .Parameters.AddWithValue("@IdTrab", DrAcc.Item("ASR_IdEmp").ToString)
+                    .ExecuteNonQuery()
+                    .Parameters.Clear()
+                End With
+                CnMsql.Close()
+            Loop
+        Finally
             CnMsql.Close()
-        Loop
-        CnAcc.Close()
+            CnAcc.Close()
+        End Try
         ' The password is cleared too, so another load needs it typed again.
         M1.Text = ""
         M2.Text = ""

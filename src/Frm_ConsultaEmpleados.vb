@@ -28,24 +28,27 @@ Public Class Frm_ConsultaEmpleados
         End If
         Dg1.Rows.Clear()
         CnAcc.Open()
-        CmdAcc.CommandText = Consulta
-        CmdAcc.Connection = CnAcc
-        ' CmdAcc is reused on every search, so earlier values are dropped before binding.
-        CmdAcc.Parameters.Clear()
-        If Trim(TextBox1.Text) <> "" Then
-            ' The ? marks are filled by position, so one value is added per mark, four in all, in
-            ' query order. The names given are not matched.
-            CmdAcc.Parameters.AddWithValue("@CveEmp", Buscar)
-            CmdAcc.Parameters.AddWithValue("@Nombre", Buscar)
-            CmdAcc.Parameters.AddWithValue("@Paterno", Buscar)
-            CmdAcc.Parameters.AddWithValue("@Materno", Buscar)
-        End If
-        DrAcc = CmdAcc.ExecuteReader
-        Do While DrAcc.Read()
-            Me.Dg1.Rows.Add(DrAcc(0).ToString, DrAcc(1).ToString, DrAcc(2).ToString)
-        Loop
-        CmdAcc.Parameters.Clear()
-        CnAcc.Close()
+        Try
+            CmdAcc.CommandText = Consulta
+            CmdAcc.Connection = CnAcc
+            ' CmdAcc is reused on every search, so earlier values are dropped before binding.
+            CmdAcc.Parameters.Clear()
+            If Trim(TextBox1.Text) <> "" Then
+                ' The ? marks are filled by position, so one value is added per mark, four in all, in
+                ' query order. The names given are not matched.
+                CmdAcc.Parameters.AddWithValue("@CveEmp", Buscar)
+                CmdAcc.Parameters.AddWithValue("@Nombre", Buscar)
+                CmdAcc.Parameters.AddWithValue("@Paterno", Buscar)
+                CmdAcc.Parameters.AddWithValue("@Materno", Buscar)
+            End If
+            DrAcc = CmdAcc.ExecuteReader
+            Do While DrAcc.Read()
+                Me.Dg1.Rows.Add(DrAcc(0).ToString, DrAcc(1).ToString, DrAcc(2).ToString)
+            Loop
+            CmdAcc.Parameters.Clear()
+        Finally
+            CnAcc.Close()
+        End Try
     End Sub
 
     Private Sub Frm_ConsultaEmpleados_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

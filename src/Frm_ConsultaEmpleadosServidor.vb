@@ -27,20 +27,23 @@ Public Class Frm_ConsultaEmpleadosServidor
         End If
         Dg1.Rows.Clear()
         CnMsql.Open()
-        Cmd.CommandText = Consulta
-        Cmd.Connection = CnMsql
-        ' Cmd is reused on every search, so old parameters are dropped first.
-        Cmd.Parameters.Clear()
-        If Trim(TextBox1.Text) <> "" Then
-            ' Untrimmed text keeps its spaces inside the "%text%" pattern.
-            Cmd.Parameters.AddWithValue("@Buscar", "%" & TextBox1.Text & "%")
-        End If
-        Dr = Cmd.ExecuteReader
-        Do While Dr.Read()
-            Me.Dg1.Rows.Add(Dr(0).ToString, Dr(1).ToString, Dr(2).ToString)
-        Loop
-        Cmd.Parameters.Clear()
-        CnMsql.Close()
+        Try
+            Cmd.CommandText = Consulta
+            Cmd.Connection = CnMsql
+            ' Cmd is reused on every search, so old parameters are dropped first.
+            Cmd.Parameters.Clear()
+            If Trim(TextBox1.Text) <> "" Then
+                ' Untrimmed text keeps its spaces inside the "%text%" pattern.
+                Cmd.Parameters.AddWithValue("@Buscar", "%" & TextBox1.Text & "%")
+            End If
+            Dr = Cmd.ExecuteReader
+            Do While Dr.Read()
+                Me.Dg1.Rows.Add(Dr(0).ToString, Dr(1).ToString, Dr(2).ToString)
+            Loop
+            Cmd.Parameters.Clear()
+        Finally
+            CnMsql.Close()
+        End Try
     End Sub
 
     Private Sub Frm_ConsultaEmpleados_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -14,7 +14,7 @@ Public Class Frm_Incapacidades
         End If
         If Trim(Me.TextBox3.Text) = "" Then
             MsgBox("Primero ingrese el trabajador", MsgBoxStyle.Information, Letrero)
-            Funciones.Enfoca(Me.TextBox3)
+            Funciones.Enfoca(Me.TextBox4)
             Exit Sub
         End If
 
@@ -43,16 +43,19 @@ Public Class Frm_Incapacidades
         Dim Existe As Integer = 0
 
         Cn.Open()
-        Cmd.Connection = Cn
-        Cmd.CommandText = sql
-        Dr = Cmd.ExecuteReader
+        Try
+            Cmd.Connection = Cn
+            Cmd.CommandText = sql
+            Dr = Cmd.ExecuteReader
 
-        ' Any returned row is enough to refuse; the loop just drains the reader before the
-        ' connection closes.
-        Do While Dr.Read
-            Existe = 1
-        Loop
-        Cn.Close()
+            ' Any returned row is enough to refuse; the loop just drains the reader before the
+            ' connection closes.
+            Do While Dr.Read
+                Existe = 1
+            Loop
+        Finally
+            Cn.Close()
+        End Try
 
         If Existe = 1 Then
             MsgBox("El empleado registrado, ya cuenta con una incapacidad asignada,verifique", MsgBoxStyle.Information, Letrero)
@@ -111,16 +114,19 @@ Public Class Frm_Incapacidades
             Dim sql As String = "SELECT AS_Id,AS_Nombre + ' ' + AS_Paterno + ' ' + AS_Materno FROM AS_Empleados WHERE AS_CveEmp='" & Replace(Me.TextBox1.Text, "'", "''") & "' AND AS_Status=1"
 
             CnAcc.Open()
-            CmdAcc.Connection = CnAcc
-            CmdAcc.CommandText = sql
-            DrAcc = CmdAcc.ExecuteReader
-            ' If several rows match, the last one read sets the name and id.
-            Do While DrAcc.Read
-                TextBox2.Text = DrAcc(1).ToString
-                Txt_IdEmpleado.Text = DrAcc(0).ToString
-            Loop
+            Try
+                CmdAcc.Connection = CnAcc
+                CmdAcc.CommandText = sql
+                DrAcc = CmdAcc.ExecuteReader
+                ' If several rows match, the last one read sets the name and id.
+                Do While DrAcc.Read
+                    TextBox2.Text = DrAcc(1).ToString
+                    Txt_IdEmpleado.Text = DrAcc(0).ToString
+                Loop
 
-            CnAcc.Close()
+            Finally
+                CnAcc.Close()
+            End Try
         End If
 
     End Sub

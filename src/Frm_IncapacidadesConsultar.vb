@@ -25,13 +25,16 @@ Public Class Frm_IncapacidadesConsultar
         End If
         Dg1.Rows.Clear()
         CnAcc.Open()
-        CmdAcc.CommandText = Sql
-        CmdAcc.Connection = CnAcc
-        DrAcc = CmdAcc.ExecuteReader()
-        Do While DrAcc.Read()
-            Dg1.Rows.Add(DrAcc(0).ToString(), DrAcc(1).ToString(), DrAcc(2).ToString(), DrAcc(3).ToString())
-        Loop
-        CnAcc.Close()
+        Try
+            CmdAcc.CommandText = Sql
+            CmdAcc.Connection = CnAcc
+            DrAcc = CmdAcc.ExecuteReader()
+            Do While DrAcc.Read()
+                Dg1.Rows.Add(DrAcc(0).ToString(), DrAcc(1).ToString(), DrAcc(2).ToString(), DrAcc(3).ToString())
+            Loop
+        Finally
+            CnAcc.Close()
+        End Try
     End Sub
     Private Sub Frm_ConsultaEmpleados_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dg1.Rows.Clear()

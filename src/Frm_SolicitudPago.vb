@@ -14,15 +14,18 @@ Public Class Frm_SolicitudPago
             Dim Nombre As String
             Nombre = "SELECT AS_Id,AS_Nombre + ' ' + AS_Paterno + ' ' + AS_Materno FROM AS_Empleados WHERE AS_CveEmp='" & Replace(TextBox1.Text, "'", "''") & "' AND AS_Status=1"
             CnAcc.Open()
-            CmdAcc.Connection = CnAcc
-            CmdAcc.CommandText = Nombre
-            DrAcc = CmdAcc.ExecuteReader
-            ' If several active rows share the code, the last one read fills both boxes.
-            While DrAcc.Read
-                TextBox2.Text = DrAcc.Item(1).ToString
-                Txt_IdEmpleado.Text = DrAcc.Item(0).ToString
-            End While
-            CnAcc.Close()
+            Try
+                CmdAcc.Connection = CnAcc
+                CmdAcc.CommandText = Nombre
+                DrAcc = CmdAcc.ExecuteReader
+                ' If several active rows share the code, the last one read fills both boxes.
+                While DrAcc.Read
+                    TextBox2.Text = DrAcc.Item(1).ToString
+                    Txt_IdEmpleado.Text = DrAcc.Item(0).ToString
+                End While
+            Finally
+                CnAcc.Close()
+            End Try
         End If
     End Sub
 
@@ -53,13 +56,16 @@ Public Class Frm_SolicitudPago
                 ' becomes "2024-03-05 00:00:00" and matches only rows stored at midnight.
                 Cmd.Parameters.AddWithValue("@Fecha", Fecha1.ToString("yyyy-MM-dd HH:mm:ss"))
                 Cn.Open()
-                Cmd.Connection = Cn
-                Dr = Cmd.ExecuteReader
-                ' Any returned row counts as a duplicate.
-                Do While Dr.Read
-                    Encontro = 1
-                Loop
-                Cn.Close()
+                Try
+                    Cmd.Connection = Cn
+                    Dr = Cmd.ExecuteReader
+                    ' Any returned row counts as a duplicate.
+                    Do While Dr.Read
+                        Encontro = 1
+                    Loop
+                Finally
+                    Cn.Close()
+                End Try
 
                 If Encontro = 1 Then
                     MsgBox("Ya existe una solicitud para la fecha y empleado", MsgBoxStyle.Information, Letrero)

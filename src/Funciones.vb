@@ -68,8 +68,8 @@ Module Funciones
         Txt.Focus()
     End Sub
     Sub Escribir(ByVal Nombre As String, ByVal Opcion As String, ByVal Mnsg As String)
-        Dim FechaYHora As Date = Format(Now, "")
-        FechaYHora = Format(FechaYHora, "dd/MM/yyyy HH:mm:ss")
+        Dim Ahora As Date = Now
+        Dim FechaYHora As String = Format(Ahora, "dd/MM/yyyy HH:mm:ss")
         ' There is one log file per month, named with MMyyyy. C:\Registros must already exist or
         ' this call throws.
         If Not File.Exists("C:\Registros\File" & Format(Date.Today, "MMyyyy") & ".mds") Then

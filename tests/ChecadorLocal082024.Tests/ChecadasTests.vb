@@ -121,6 +121,8 @@ Public Class ChecadasTests
         Assert.StartsWith("BIENVENIDO NUEVAMENTE HORA:", Checa(1, "RPERMISO"))
         Assert.StartsWith("YA HABIA REGISTRADO SU REGRESO DE PERMISO A LAS", Checa(1, "RPERMISO"))
         Assert.Contains(vbTab & "qq" & vbTab & "1" & vbTab & "UPDATE AS_Registros SET ASR_RPermiso=", File.ReadAllText(Bitacora))
+        Dim Marca = Date.ParseExact(File.ReadAllText(Bitacora).Split(vbTab)(0), "dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+        Assert.InRange(Marca, Now.AddMinutes(-1), Now)
     End Sub
 
     <Fact>

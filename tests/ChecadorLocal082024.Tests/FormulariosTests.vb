@@ -51,12 +51,21 @@ Public Class FormulariosTests
         Assert.Equal("El usuario que intenta importar ya se encuentra registrado,se actualizarán sus datos", Mensajes(1))
         Assert.Equal(1L, Local("SELECT COUNT(*) FROM AS_Empleados"))
         Assert.Equal(2L, Local("SELECT COUNT(*) FROM AS_HorariosTrab"))
+
+        ' An employee with no photo on the server is imported with the schedule.
+        Dim SinFoto = EmpleadoCentral("C8", 1)
+        Central("UPDATE NS_Empleados SET DQImagen=NULL WHERE DQId_Empleado=@p0", SinFoto)
+        F.TextBox1.Text = "C8"
+        Salir(F.TextBox1)
+        F.Button2.PerformClick()
+        Assert.Equal(2L, Local("SELECT COUNT(*) FROM AS_HorariosTrab WHERE ATH_IdEmpleado=" & SinFoto))
     End Sub
 
     <Fact>
     Sub DepuraLosEmpleadosDeLaTiendaConSuContrasena()
         Dim Id1 = EmpleadoCentral("C1", 1), Id2 = EmpleadoCentral("C2", 3), Otra = EmpleadoCentral("C3", 1)
         Central("UPDATE NS_Empleados SET DQId_Empresa=2 WHERE DQId_Empleado=@p0", Otra)
+        Central("UPDATE NS_Empleados SET DQImagen=NULL WHERE DQId_Empleado=@p0", Id2)
         Empleado(99, "X", 1)
         Dim F = Proyecto.Forms.Frm_Depurar
         F.Show()
@@ -127,6 +136,9 @@ Public Class FormulariosTests
             Local("INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_Entr,ASR_Salida)VALUES(4,'" & Dia.ToString("yyyy-MM-dd 00:00:00") & "','" & Dia.AddMinutes(If(Dias = 1, 460, 540)).ToString("yyyy-MM-dd HH:mm:ss") & "','" & Dia.ToString("yyyy-MM-dd 18:00:00") & "')")
             Central("INSERT INTO NS_Registros(NSR_IdTrab,NS_FecReg)VALUES(4,@p0)", Dia)
         Next
+        ' A record with no entry, read after one that was on time.
+        Local("INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_SComer)VALUES(5,'" & Today.AddDays(-1).ToString("yyyy-MM-dd 00:00:00") & "','" & Today.AddDays(-1).ToString("yyyy-MM-dd 14:00:00") & "')")
+        Central("INSERT INTO NS_Registros(NSR_IdTrab,NS_FecReg)VALUES(5,@p0)", Today.AddDays(-1))
         Local("INSERT INTO AS_HorariosTrab VALUES(4," & Weekday(Today.AddDays(-3), vbMonday) & ",'07:15:00')")
         Dim F = Proyecto.Forms.Frm_CargarAsistenciasAnt
         F.Show()
@@ -140,5 +152,6 @@ Public Class FormulariosTests
         Assert.Equal("07:15:00,08:00:00", Central("SELECT group_concat(NS_HoraEntrada ORDER BY NS_FecReg) FROM NS_Registros WHERE NS_Asistencia=1 AND NS_TiendaRegistro=1 AND HOUR(NS_Salida)=18"))
         Assert.Equal(DBNull.Value, Central("SELECT NS_Salida FROM NS_Registros WHERE NS_FecReg=@p0", Today.AddDays(-10)))
         Assert.Equal("0,1", Central("SELECT group_concat(NS_Puntual ORDER BY NS_FecReg) FROM NS_Registros WHERE NS_Asistencia=1"))
+        Assert.Equal(0, Central("SELECT NS_Puntual FROM NS_Registros WHERE NSR_IdTrab=5"))
     End Sub
 End Class
