@@ -94,13 +94,13 @@ Public MustInherit Class Entorno
               String.Join(",", Enumerable.Range(1, 10).Select(Function(I) "'" & Huella & "'")) & ")")
     End Sub
 
-    ''' <summary>An active employee of the store on the central server, with prints, photo and two schedule rows; its id.</summary>
-    Protected Shared Function EmpleadoCentral(ByVal Clave As String, ByVal Tipo As Integer) As Integer
+    ''' <summary>An active employee of the store on the central server, with prints, photo (unless ConFoto is False) and two schedule rows; its id.</summary>
+    Protected Shared Function EmpleadoCentral(ByVal Clave As String, ByVal Tipo As Integer, Optional ByVal ConFoto As Boolean = True) As Integer
         Dim Foto As New MemoryStream
         Using Imagen As New Bitmap(8, 8)
             Imagen.Save(Foto, Imaging.ImageFormat.Jpeg)
         End Using
-        Central("INSERT INTO NS_Empleados(DQId_Empresa,DQNombre,DQAPaterno,DQAMaterno,DQClaveEmp,DQTipo_Empleado,DQId_TipoPago,DQCurp,DQImagen,DQStatus)VALUES(1,'LUIS','PEREZ','GOMEZ',@p0,@p1,1,'PEGL800101HDFRMS09',@p2,1)", Clave, Tipo, Foto.ToArray())
+        Central("INSERT INTO NS_Empleados(DQId_Empresa,DQNombre,DQAPaterno,DQAMaterno,DQClaveEmp,DQTipo_Empleado,DQId_TipoPago,DQCurp,DQImagen,DQStatus)VALUES(1,'LUIS','PEREZ','GOMEZ',@p0,@p1,1,'PEGL800101HDFRMS09',@p2,1)", Clave, Tipo, If(ConFoto, CObj(Foto.ToArray()), DBNull.Value))
         Dim Id As Integer = CInt(Central("SELECT DQId_Empleado FROM NS_Empleados WHERE DQClaveEmp=@p0", Clave))
         Central("INSERT INTO NS_Huellas(NSH_IdEmpleado,NSH_Huella1)VALUES(@p0,'H1')", Id)
         Central("INSERT INTO NS_HorariosTrab VALUES(@p0,1,'09:00:00'),(@p0,2,'10:00:00')", Id)

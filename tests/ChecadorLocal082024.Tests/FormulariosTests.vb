@@ -53,8 +53,7 @@ Public Class FormulariosTests
         Assert.Equal(2L, Local("SELECT COUNT(*) FROM AS_HorariosTrab"))
 
         ' An employee with no photo on the server is imported with the schedule.
-        Dim SinFoto = EmpleadoCentral("C8", 1)
-        Central("UPDATE NS_Empleados SET DQImagen=NULL WHERE DQId_Empleado=@p0", SinFoto)
+        Dim SinFoto = EmpleadoCentral("C8", 1, ConFoto:=False)
         F.TextBox1.Text = "C8"
         Salir(F.TextBox1)
         F.Button2.PerformClick()
@@ -63,9 +62,8 @@ Public Class FormulariosTests
 
     <Fact>
     Sub DepuraLosEmpleadosDeLaTiendaConSuContrasena()
-        Dim Id1 = EmpleadoCentral("C1", 1), Id2 = EmpleadoCentral("C2", 3), Otra = EmpleadoCentral("C3", 1)
+        Dim Id1 = EmpleadoCentral("C1", 1), Id2 = EmpleadoCentral("C2", 3, ConFoto:=False), Otra = EmpleadoCentral("C3", 1)
         Central("UPDATE NS_Empleados SET DQId_Empresa=2 WHERE DQId_Empleado=@p0", Otra)
-        Central("UPDATE NS_Empleados SET DQImagen=NULL WHERE DQId_Empleado=@p0", Id2)
         Empleado(99, "X", 1)
         Dim F = Proyecto.Forms.Frm_Depurar
         F.Show()
