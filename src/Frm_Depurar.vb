@@ -34,7 +34,7 @@ Public Class Frm_Depurar
             While Dr.Read
                 ' The AS_Id=-1 filter is meant to match nothing; the recordset is opened only to
                 ' append a new row.
-                Call Mysql("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
+                AbrirRecordset("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
                 ARs.AddNew()
                 ARs.Fields("AS_Id").Value = Dr("DQId_Empleado")
                 ARs.Fields("AS_Nombre").Value = Dr("DQNombre")

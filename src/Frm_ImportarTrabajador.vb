@@ -75,7 +75,7 @@ Public Class Frm_ImportarTrabajador
             While Dr.Read
 
                 ' AS_Id=-1 selects no existing row, so ARs only serves to append the new one.
-                Mysql("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
+                AbrirRecordset("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
                 ARs.AddNew()
                 ARs.Fields("AS_Id").Value = Dr("DQId_Empleado")
                 ARs.Fields("AS_Nombre").Value = Dr("DQNombre")

@@ -22,17 +22,17 @@ Module Globales
     Public MsqlDa As New MySqlDataAdapter
     Public MsqlCmd As New MySqlCommand
     ''' <summary>
-    ''' Despite the name, this opens the ADO connection with Conexion.StringAccess, not the MySQL
-    ''' one. ACn must be closed when this is called, so every caller closes it right after.
+    ''' Opens ACn on the local store (Conexion.StringAccess) and ARs on Sql. ACn must be closed
+    ''' when this is called, so every caller closes it right after.
     ''' </summary>
-    Sub Mysql(ByVal Sql As String)
+    Sub AbrirRecordset(ByVal Sql As String)
 
         ACn.Open(Conexion.StringAccess)
         ' The default ADO lock type is read-only. Optimistic locking with a client cursor is what
         ' lets callers AddNew and Update on ARs.
         ARs.LockType = LockTypeEnum.adLockOptimistic
         ARs.CursorLocation = CursorLocationEnum.adUseClientBatch
-        ARs.Open((Sql), ACn, CursorTypeEnum.adOpenStatic)
+        ARs.Open(Sql, ACn, CursorTypeEnum.adOpenStatic)
 
     End Sub
 
@@ -149,7 +149,7 @@ Module Globales
 
                 ' The AS_Id=-1 query returns no rows. It only opens an updatable recordset with the
                 ' table's columns so AddNew can add one.
-                Mysql("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
+                AbrirRecordset("SELECT * FROM AS_Empleados WHERE AS_Id=-1")
                 ARs.AddNew()
                 ARs.Fields("AS_Id").Value = Id
                 ARs.Fields("AS_Nombre").Value = Dr.Item("DQNombre")
@@ -173,7 +173,7 @@ Module Globales
                 ARs.Fields("AS_Empresa").Value = NTienda
                 ARs.Fields("AS_CURP").Value = Dr.Item("DQCurp").ToString
                 ARs.Update()
-                ' Mysql opens ACn on every call, so ACn is closed after each row.
+                ' AbrirRecordset opens ACn on every call, so ACn is closed after each row.
                 ACn.Close()
 
                 ' An employee with no photo on the server gets none on disk. The save fails if
@@ -1079,7 +1079,7 @@ ns_Registro:
             ' As in CargaR_Registros, only an Idd of 1 marks the row as uploaded, so a row whose
             ' upload failed or returned 0 is sent again by the next run.
             If Valor = 1 Then
-                Mysql("UPDATE AS_Registros SET ASR_Subir=0,ASR_DiaActual=0 WHERE ASR_IdEmp=" & DrAcc("ASR_IdEmp").ToString & " AND ASR_Fecha=#" & Format(CDate(DrAcc("ASR_Fecha").ToString), "yyyy-MM-dd") & "#")
+                AbrirRecordset("UPDATE AS_Registros SET ASR_Subir=0,ASR_DiaActual=0 WHERE ASR_IdEmp=" & DrAcc("ASR_IdEmp").ToString & " AND ASR_Fecha=#" & Format(CDate(DrAcc("ASR_Fecha").ToString), "yyyy-MM-dd") & "#")
                 ACn.Close()
             End If
         End While
@@ -1140,7 +1140,7 @@ ns_Registro:
             ' Only an Idd of 1 from the stored procedure marks today's row as uploaded. Any other
             ' value leaves ASR_Subir at 1, so the next run sends the row again.
             If Valor = 1 Then
-                Mysql("UPDATE AS_Registros SET ASR_Subir=0,ASR_DiaActual=0 WHERE ASR_IdEmp=" & DrAcc("ASR_IdEmp").ToString & " AND ASR_Fecha=#" & Format(Now, "yyyy-MM-dd") & "#")
+                AbrirRecordset("UPDATE AS_Registros SET ASR_Subir=0,ASR_DiaActual=0 WHERE ASR_IdEmp=" & DrAcc("ASR_IdEmp").ToString & " AND ASR_Fecha=#" & Format(Now, "yyyy-MM-dd") & "#")
                 ACn.Close()
             End If
 
