@@ -226,33 +226,33 @@ Module Globales
 #Region "Trans_Trab"
 
     ''' <summary>
-    ''' Dispatches on the button code. The local Letrero hides the module field of the same name, so
-    ''' the field is not changed. An unknown code returns Nothing.
+    ''' Dispatches on the button code and returns the message of the punch. An unknown code
+    ''' returns Nothing.
     ''' </summary>
-    Function TransTrabajadores(ByVal IdEmpleado As Long, ByVal Nombre As String, ByVal ClaveEmp As String, ByVal IdBotton1 As String) As String
+    Function TransTrabajadores(ByVal IdEmpleado As Long, ByVal Nombre As String, ByVal ClaveEmp As String, ByVal IdBoton As String) As String
 
-        Dim Letrero As String
+        Dim Mensaje As String
 
-        Select Case IdBotton1
+        Select Case IdBoton
             Case "ENTRADA"
-                Letrero = Registra_Entrada(IdEmpleado)
+                Mensaje = Registra_Entrada(IdEmpleado)
             Case "SCOMER"
-                Letrero = Registra_SComer(IdEmpleado)
+                Mensaje = Registra_SComer(IdEmpleado)
             Case "RCOMER"
-                Letrero = Registra_RComer(IdEmpleado)
+                Mensaje = Registra_RComer(IdEmpleado)
             Case "SCOMER1"
-                Letrero = SComer1(IdEmpleado)
+                Mensaje = SComer1(IdEmpleado)
             Case "RCOMER1"
-                Letrero = RComer1(IdEmpleado)
+                Mensaje = RComer1(IdEmpleado)
             Case "SPERMISO"
-                Letrero = Registra_SPermiso(IdEmpleado)
+                Mensaje = Registra_SPermiso(IdEmpleado)
             Case "RPERMISO"
-                Letrero = Registra_RPermiso(IdEmpleado)
+                Mensaje = Registra_RPermiso(IdEmpleado)
             Case "SALIDA"
-                Letrero = Registra_Salida(IdEmpleado)
+                Mensaje = Registra_Salida(IdEmpleado)
         End Select
 
-        Return Letrero
+        Return Mensaje
 
     End Function
 
@@ -673,19 +673,17 @@ Module Globales
                     End If
 
                     If Trim(DrAcc("ASR_SComer").ToString) <> "" Then
-                        ' Names here don't follow the columns: HoraSalidaComer1 holds ASR_SComer,
-                        ' HoraSalidaComer holds ASR_RComer and HoraRegComer holds ASR_SComer1.
-                        HoraSalidaComer1 = CDate(Format(CDate(DrAcc("ASR_SComer").ToString), "dd/MM/yyyy HH:mm:ss"))
+                        HoraSalidaComer = CDate(Format(CDate(DrAcc("ASR_SComer").ToString), "dd/MM/yyyy HH:mm:ss"))
 
                     End If
                     If Trim(DrAcc("ASR_RComer").ToString) <> "" Then
-                        HoraSalidaComer = CDate(DrAcc("ASR_RComer").ToString)
-                        HoraSalidaComer = HoraSalidaComer.ToString("dd/MM/yyyy HH:mm:ss")
+                        HoraRegComer = CDate(DrAcc("ASR_RComer").ToString)
+                        HoraRegComer = HoraRegComer.ToString("dd/MM/yyyy HH:mm:ss")
                     End If
 
                     If Trim(DrAcc("ASR_SComer1").ToString) <> "" Then
-                        HoraRegComer = CDate(DrAcc("ASR_SComer1").ToString)
-                        HoraRegComer = HoraRegComer.ToString("dd/MM/yyyy HH:mm:ss")
+                        HoraSalidaComer1 = CDate(DrAcc("ASR_SComer1").ToString)
+                        HoraSalidaComer1 = HoraSalidaComer1.ToString("dd/MM/yyyy HH:mm:ss")
                     End If
                     If Trim(DrAcc("ASR_SPermiso").ToString) <> "" Then
                         HoraSPermiso = CDate(DrAcc("ASR_SPermiso").ToString)
@@ -700,11 +698,11 @@ Module Globales
                 CnAcc.Close()
 
 
-                If HoraSalidaComer1 = CDate("#12:00:00 AM#") Then
+                If HoraSalidaComer = CDate("#12:00:00 AM#") Then
                     Huella = "AUN NO HA REGISTRADO SU PRIMER SALIDA A COMER"
-                ElseIf HoraSalidaComer = CDate("#12:00:00 AM#") Then
-                    Huella = "AUN NO HA REGISTRADO SU PRIMER REGRESO DE COMER"
                 ElseIf HoraRegComer = CDate("#12:00:00 AM#") Then
+                    Huella = "AUN NO HA REGISTRADO SU PRIMER REGRESO DE COMER"
+                ElseIf HoraSalidaComer1 = CDate("#12:00:00 AM#") Then
                     Huella = "AUN NO HA REGISTRADO SU SEGUNDA SALIDA A COMER"
                 ElseIf HoraSPermiso <> CDate("#12:00:00 AM#") And HoraRPermiso = CDate("#12:00:00 AM#") Then
                     Huella = "AUN NO HA REGISTRADO SU REGRESO DE PERMISO"
@@ -712,10 +710,9 @@ Module Globales
                     TiempoComer = 60
                     Retorno = 0
                     ' The fixed 60-minute minimum is measured from the second meal exit
-                    ' (ASR_SComer1). The message text repeats the 60, so both must change
-                    ' together.
-                    If DateDiff(DateInterval.Minute, HoraRegComer, DiaEntrada) < TiempoComer Then
-                        Huella = "AUN NO PUEDE REGISTRAR SU REGRESO DE COMER," & vbCrLf & "TIENE QUE ESPERAR POR LO MENOS 60 MINUTOS (TIEMPO TANSCURRIDO " & DateDiff(DateInterval.Minute, HoraRegComer, DiaEntrada) & " MINUTOS)"
+                    ' (ASR_SComer1).
+                    If DateDiff(DateInterval.Minute, HoraSalidaComer1, DiaEntrada) < TiempoComer Then
+                        Huella = "AUN NO PUEDE REGISTRAR SU REGRESO DE COMER," & vbCrLf & "TIENE QUE ESPERAR POR LO MENOS " & TiempoComer & " MINUTOS (TIEMPO TANSCURRIDO " & DateDiff(DateInterval.Minute, HoraSalidaComer1, DiaEntrada) & " MINUTOS)"
                     Else
                         Retorno = 1
                     End If
@@ -871,21 +868,20 @@ Module Globales
     ''' </summary>
     Function Registra_Salida(ByVal IdEmpleado1 As Integer) As String
 
-        Dim DiaEntrada, TXT_SCOMER, TXT_RCOMER, TXT_RPERMISO, TXT_SPERMISO As Date
+        Dim DiaEntrada As Date
         Dim HoraEntrada, SalidaComer, RegresoComer, SalidaComer1, RegresoComer1, SPermiso, RPermiso As Date
-        Dim DiaR, HorasTrabajadas As Integer
-        Dim TiempoQFalta, TiempoQDebe As Integer
+        Dim DiaR, MinutosXTrabajar As Integer
+        Dim MinutosTranscurridos, MinutosComida As Integer
 
         Dim Comer As Integer
         Dim Huella As String
-        Dim Existe, Existe1, Dia As Integer
+        Dim Existe1, Dia As Integer
 
         Dim HoraSalidaX, DiaSalidaX As Date
         HoraSalidaX = DateTime.Now
         DiaEntrada = HoraSalidaX.ToString("dd/MM/yyyy HH:mm:ss")
 
-        Dim DiaNom As Integer = Weekday(DateTime.Now, vbMonday)
-        Dia = DiaNom.ToString
+        Dia = Weekday(DateTime.Now, vbMonday)
 
         Existe1 = 0
         CnAcc.Open()
@@ -915,7 +911,7 @@ Module Globales
             Else
 
                 ' 510 minutes (08:30) is the requirement when the employee has no type row.
-                HorasTrabajadas = 510
+                MinutosXTrabajar = 510
 
                 CnAcc.Open()
                 CmdAcc.Connection = CnAcc
@@ -924,8 +920,8 @@ Module Globales
 
                 While DrAcc.Read
                     ' TE_HorasXTrabajar is read as "HH:mm", so "08:00" gives 480 minutes.
-                    HorasTrabajadas = CDbl(Mid(DrAcc("TE_HorasXTrabajar").ToString, 1, 2)) * 60
-                    HorasTrabajadas = HorasTrabajadas + CInt(Mid(DrAcc("TE_HorasXTrabajar").ToString, 4, 2))
+                    MinutosXTrabajar = CInt(Mid(DrAcc("TE_HorasXTrabajar").ToString, 1, 2)) * 60
+                    MinutosXTrabajar = MinutosXTrabajar + CInt(Mid(DrAcc("TE_HorasXTrabajar").ToString, 4, 2))
                     Comer = CInt(DrAcc("TE_Come").ToString)
 
                 End While
@@ -933,7 +929,7 @@ Module Globales
                 ' Dia comes from Weekday with Monday as day 1, so 7 is Sunday. With TEBodega 0,
                 ' the requirement then drops to 450 minutes (07:30).
                 If Dia = 7 And TEBodega = 0 Then
-                    HorasTrabajadas = 450
+                    MinutosXTrabajar = 450
                 End If
 
                 CnAcc.Open()
@@ -947,12 +943,12 @@ Module Globales
                     End If
 
                     If Trim(DrAcc("ASR_SComer").ToString) <> "" Then
-                        TXT_SCOMER = CDate(Format(CDate(DrAcc("ASR_SComer").ToString), "dd/MM/yyyy HH:mm:ss"))
+                        SalidaComer = CDate(Format(CDate(DrAcc("ASR_SComer").ToString), "dd/MM/yyyy HH:mm:ss"))
 
                     End If
                     If Trim(DrAcc("ASR_RComer").ToString) <> "" Then
-                        TXT_RCOMER = CDate(DrAcc("ASR_RComer").ToString)
-                        TXT_RCOMER = TXT_RCOMER.ToString("dd/MM/yyyy HH:mm:ss")
+                        RegresoComer = CDate(DrAcc("ASR_RComer").ToString)
+                        RegresoComer = RegresoComer.ToString("dd/MM/yyyy HH:mm:ss")
                     End If
 
                     If Trim(DrAcc("ASR_SComer1").ToString) <> "" Then
@@ -964,19 +960,19 @@ Module Globales
                         RegresoComer1 = RegresoComer1.ToString("dd/MM/yyyy HH:mm:ss")
                     End If
                     If Trim(DrAcc("ASR_SPermiso").ToString) <> "" Then
-                        TXT_SPERMISO = CDate(DrAcc("ASR_SPermiso").ToString)
-                        TXT_SPERMISO = TXT_SPERMISO.ToString("dd/MM/yyyy HH:mm:ss")
+                        SPermiso = CDate(DrAcc("ASR_SPermiso").ToString)
+                        SPermiso = SPermiso.ToString("dd/MM/yyyy HH:mm:ss")
                     End If
                     If Trim(DrAcc("ASR_RPermiso").ToString) <> "" Then
-                        TXT_RPERMISO = CDate(DrAcc("ASR_RPermiso").ToString)
-                        TXT_RPERMISO = TXT_RPERMISO.ToString("dd/MM/yyyy HH:mm:ss")
+                        RPermiso = CDate(DrAcc("ASR_RPermiso").ToString)
+                        RPermiso = RPermiso.ToString("dd/MM/yyyy HH:mm:ss")
                     End If
                 End While
                 CnAcc.Close()
 
-                If TXT_SCOMER = CDate("#12:00:00 AM#") Then
+                If SalidaComer = CDate("#12:00:00 AM#") Then
                     Huella = "AUN NO HA REGISTRADO SU SALIDA A COMER"
-                ElseIf TXT_RCOMER = CDate("#12:00:00 AM#") Then
+                ElseIf RegresoComer = CDate("#12:00:00 AM#") Then
                     Huella = "AUN NO HA REGISTRADO SU REGRESO DE COMER"
                 Else
                     ' Only a TE_Come of exactly 2 demands the second meal here; a higher value
@@ -991,21 +987,21 @@ Module Globales
                             GoTo ns_Registro
                         End If
                     End If
-                    If TXT_SPERMISO <> CDate("#12:00:00 AM#") And TXT_RPERMISO = CDate("#12:00:00 AM#") Then
+                    If SPermiso <> CDate("#12:00:00 AM#") And RPermiso = CDate("#12:00:00 AM#") Then
                         Huella = "AUN NO HA REGISTRADO SU REGRESO DE PERMISO"
                     Else
                         ' Worked minutes are entry-to-now minus the first meal, and minus the
                         ' second meal only when TE_Come is exactly 2. Time out on permission is
                         ' not subtracted. Example: entry 09:00, meal 14:00 to 15:00, exit 18:30
                         ' gives 570 - 60 = 510, which just meets an 08:30 requirement.
-                        TiempoQFalta = DateDiff(DateInterval.Minute, HoraEntrada, DiaEntrada)
-                        TiempoQDebe = DateDiff(DateInterval.Minute, TXT_SCOMER, TXT_RCOMER)
+                        MinutosTranscurridos = DateDiff(DateInterval.Minute, HoraEntrada, DiaEntrada)
+                        MinutosComida = DateDiff(DateInterval.Minute, SalidaComer, RegresoComer)
                         If Comer = 2 Then
-                            TiempoQDebe = TiempoQDebe + DateDiff(DateInterval.Minute, SalidaComer1, RegresoComer1)
+                            MinutosComida = MinutosComida + DateDiff(DateInterval.Minute, SalidaComer1, RegresoComer1)
                         End If
-                        If (TiempoQFalta - TiempoQDebe) < HorasTrabajadas Then
+                        If (MinutosTranscurridos - MinutosComida) < MinutosXTrabajar Then
                             ' TimeSpan.FromMinutes prints hh:mm:ss, so 510 shows as 08:30:00.
-                            Huella = "AUN NO PUEDE REGISTRAR SALIDA,HORAS X TRABAJAR " & TimeSpan.FromMinutes(HorasTrabajadas).ToString & " HRS." & vbCrLf & "HORAS TRABAJADAS " & TimeSpan.FromMinutes(TiempoQFalta - TiempoQDebe).ToString & " HRS." & vbCrLf & "TIEMPO FALTANTE " & TimeSpan.FromMinutes(HorasTrabajadas - (TiempoQFalta - TiempoQDebe)).ToString & " HRS."
+                            Huella = "AUN NO PUEDE REGISTRAR SALIDA,HORAS X TRABAJAR " & TimeSpan.FromMinutes(MinutosXTrabajar).ToString & " HRS." & vbCrLf & "HORAS TRABAJADAS " & TimeSpan.FromMinutes(MinutosTranscurridos - MinutosComida).ToString & " HRS." & vbCrLf & "TIEMPO FALTANTE " & TimeSpan.FromMinutes(MinutosXTrabajar - (MinutosTranscurridos - MinutosComida)).ToString & " HRS."
                             GoTo ns_Registro
                         End If
                         CnAcc.Open()
