@@ -1,10 +1,7 @@
 Imports ADODB
 Imports System.IO
 Imports MySql.Data.MySqlClient
-Imports System.Media
 Imports DPUruNet
-Imports System.Runtime.InteropServices
-Imports System.Security.Cryptography
 Module Globales
 
     'Connection
@@ -265,7 +262,6 @@ Module Globales
         Dim DiaEntrada, HoraEnt As Date
         Dim Huella As String
         Dim Existe As Integer
-        Dim HoraEntrada As String
         Dim Retardo As Integer
 
         DiaEntrada = CDate(Date.Today & " " & TimeOfDay)
@@ -300,7 +296,6 @@ Module Globales
                 ' reading dates day-first. Under a month-first culture, day and month would swap
                 ' or the value would be rejected.
                 HoraEnt = CDate(Date.Today.ToString("dd/MM/yyyy") & " " & DrAcc("ASRA_HoraEntrada").ToString)
-                HoraEntrada = DrAcc("ASRA_HoraEntrada").ToString
             End While
             CnAcc.Close()
             Retardo = 0
@@ -324,10 +319,8 @@ Module Globales
             ' meal checks and subtract nothing, and makes Registra_SComer answer that the meal is
             ' already recorded.
             If IdTipoE <> 0 Then
-                'RUTA_MYSQL ENTRADA FDS Y LUNES
                 CmdAcc.CommandText = "INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_Entr,ASR_HorasTrabajar,ASR_DiaActual,ASR_Subir,ASR_HoraEntrada,ASR_Retardo)VALUES(" & IdEmpleado1 & ",'" & Format(DiaEntrada, "dd/MM/yyyy") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','08:30:00',1,1,'" & DateTime.Now.ToString("HH:mm:ss") & "'," & Retardo & ")"
             Else
-                'RUTA_MYSQL ENTRADA L-S
                 CmdAcc.CommandText = "INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_Entr,ASR_SComer,ASR_RComer,ASR_HorasTrabajar,ASR_DiaActual,ASR_Subir,ASR_HoraEntrada,ASR_Retardo)VALUES(" & IdEmpleado1 & ",'" & Format(DiaEntrada, "dd/MM/yyyy") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','08:30:00',1,1,'" & DateTime.Now.ToString("HH:mm:ss") & "'," & Retardo & ")"
             End If
             CmdAcc.ExecuteNonQuery()
@@ -349,7 +342,6 @@ Module Globales
         Dim DiaEntrada, DiaSalidaComer As Date
         Dim Existe As Integer
         Dim Permiso As Integer
-        Dim Comer As Integer
         Dim Huella As String
 
         DiaEntrada = CDate(Date.Today & " " & TimeOfDay)
@@ -414,7 +406,7 @@ Module Globales
     Function Registra_RComer(ByVal IdEmpleado1 As Integer) As String
 
         Dim Retorno As Integer
-        Dim DiaEntrada, DiaSalidaComer, DiaRegComer As Date
+        Dim DiaSalidaComer, DiaRegComer As Date
         Dim TiempoComer As Integer
         Dim TiempoComerx As String
         Dim Huella As String
@@ -509,17 +501,13 @@ Module Globales
     ''' </summary>
     Function SComer1(ByVal IdEmpleado1 As Integer) As String
 
-        Dim Dia As Integer
         Dim HoraLaboral, HoraEntrada, DiaEntrada, HoraSalidaComer, HoraRegComer, HoraSPermiso, HoraRPermiso, HoraSalidaComer1 As Date
         Dim DiaR As Integer
         Dim Existe, Comer As Integer
         Dim Huella As String
-        Dim Permiso As Integer
 
         HoraLaboral = DateTime.Now
         DiaEntrada = HoraLaboral.ToString("dd/MM/yyyy HH:mm:ss")
-        Dim DiaNom As Integer = Weekday(DateTime.Now, vbMonday)
-        Dia = DiaNom.ToString
 
         Existe = 0
         CnAcc.Open()
@@ -621,20 +609,15 @@ Module Globales
     ''' </summary>
     Function RComer1(ByVal IdEmpleado1 As Integer) As String
 
-        Dim DiaRegistrado As Integer
         Dim DiaR As Integer
-        Dim Dia As Integer
         Dim HoraLaboral, DiaEntrada, HoraEntrada, HoraSalidaComer, HoraRegComer, HoraSalidaComer1, HoraRegComer1, HoraSPermiso, HoraRPermiso As Date
-        Dim Huella, Diax As String
+        Dim Huella As String
         Dim Retorno As Integer
         Dim Existe1, TiempoComer As Integer
 
         HoraLaboral = DateTime.Now
         DiaEntrada = HoraLaboral.ToString("dd/MM/yyyy HH:mm:ss")
 
-        Dim DiaNom As Integer = Weekday(DateTime.Now, vbMonday)
-
-        Dia = DiaNom.ToString
 
         Existe1 = 0
         CnAcc.Open()
@@ -739,9 +722,9 @@ Module Globales
 
         'Registra cuando se va de permiso
         Dim Retorno As Integer
-        Dim Diax, Huella As String
+        Dim Huella As String
         Dim DiaEntrada As Date
-        Dim Existe, Comer As Integer
+        Dim Comer As Integer
 
         CnAcc.Open()
         CmdAcc.Connection = CnAcc
@@ -809,7 +792,6 @@ Module Globales
 
         Dim Diax As Date
         Dim Huella As String
-        Dim Diay As Date
         Dim Existe As Integer
 
         Diax = DateTime.Now.ToString("yyyy/MM/dd HH:mm:ss")
@@ -1026,8 +1008,6 @@ ns_Registro:
         ' Uploads every pending row (ASR_Subir=1) from days before today, except employees of type
         ' 6, then marks each one.
         Dim Entrada, SComer, RComer, SComer1, RComer1, SPermiso, RPermiso, Salida As String
-        Dim Ruta1 As String
-        Dim Retardo1 As Integer
 
         CnAcc.Open()
         CmdAcc.Connection = CnAcc
@@ -1035,7 +1015,6 @@ ns_Registro:
         CmdAcc.CommandText = "SELECT * FROM AS_Registros INNER JOIN AS_Empleados ON AS_Empleados.AS_Id=AS_Registros.ASR_IdEmp WHERE ASR_Subir=1  AND ASR_Fecha<#" & Format(Now, "yyyy/MM/dd") & "# AND AS_TipoEmpleado<>6"
         DrAcc = CmdAcc.ExecuteReader
         While DrAcc.Read
-            'FORMA DE PLANEAR
             Entrada = "" : SComer = "" : RComer = "" : SComer1 = "" : RComer1 = "" : SPermiso = "" : RPermiso = "" : Salida = ""
             If Trim(DrAcc("ASR_Entr").ToString) <> "" Then
                 ' Missing times are sent as empty strings; present ones are reformatted as
@@ -1088,8 +1067,6 @@ ns_Registro:
     ''' </summary>
     Sub CargaR_Registros()
         Dim Entrada, SComer, RComer, SComer1, RComer1, SPermiso, RPermiso, Salida As String
-        Dim Ruta1 As String
-        Dim Retardo1 As Integer
 
         CnAcc.Open()
         CmdAcc.Connection = CnAcc
@@ -1100,7 +1077,6 @@ ns_Registro:
         CmdAcc.CommandText = "SELECT * FROM AS_Registros INNER JOIN AS_Empleados ON AS_Empleados.AS_Id=AS_Registros.ASR_IdEmp WHERE ASR_Subir=1  AND ASR_Fecha=#" & Format(Now, "yyyy/MM/dd") & "# AND AS_TipoEmpleado<>6"
         DrAcc = CmdAcc.ExecuteReader
         While DrAcc.Read
-            'FORMA DE PLANEAR
             Entrada = "" : SComer = "" : RComer = "" : SComer1 = "" : RComer1 = "" : SPermiso = "" : RPermiso = "" : Salida = ""
             If Trim(DrAcc("ASR_Entr").ToString) <> "" Then
                 Entrada = Format(CDate(DrAcc("ASR_Entr").ToString), "yyyy-MM-dd HH:mm:ss")
