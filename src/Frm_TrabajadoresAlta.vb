@@ -30,8 +30,6 @@ Public Class Frm_TrabajadoresAlta
 
     Private Sub Frm_TrabajadoresAlta_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         InicializaDedos()
-        Dim result As DPUruNet.Constants.ResultCode
-        result = DPUruNet.Constants.ResultCode.DP_DEVICE_FAILURE
         ' OnCaptured moves each capture onto the UI thread before it writes to controls. With this
         ' check off, WinForms does not throw when a control is written from another thread.
         CheckForIllegalCrossThreadCalls = False
@@ -61,16 +59,16 @@ Public Class Frm_TrabajadoresAlta
         ComboBox1.Items.Add("")
         ComboBox2.Items.Add("")
         CnAcc.Open()
-        cmdAcc.Connection = CnAcc
-        cmdAcc.CommandText = "SELECT TE_Id,TE_Descripcion,TE_Status,TE_Come,TE_TiempoComida,TE_HorasxTrabajar FROM AS_TipoEmpleado WHERE TE_Status=1"
-        DrAcc = cmdAcc.ExecuteReader()
+        CmdAcc.Connection = CnAcc
+        CmdAcc.CommandText = "SELECT TE_Id,TE_Descripcion,TE_Status,TE_Come,TE_TiempoComida,TE_HorasxTrabajar FROM AS_TipoEmpleado WHERE TE_Status=1"
+        DrAcc = CmdAcc.ExecuteReader()
         While DrAcc.Read
             ' Item 1 is TE_Descripcion and item 0 is TE_Id, by position in the SELECT list.
             ' Reordering the columns breaks the pairing.
             ComboBox1.Items.Add(DrAcc.Item(1).ToString)
             ComboBox2.Items.Add(DrAcc.Item(0).ToString)
         End While
-        cmdAcc.Connection.Close()
+        CmdAcc.Connection.Close()
         CnAcc.Close()
 
         Limpiar_Campos()
@@ -675,7 +673,7 @@ Public Class Frm_TrabajadoresAlta
     ''' and starts the finger's samples over.
     ''' </summary>
     Public Function CheckCaptureResult(ByVal captureResult As CaptureResult) As Boolean
-        If (captureResult.Data Is Nothing) = True Or captureResult.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
+        If captureResult.Data Is Nothing Or captureResult.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
             If captureResult.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
                 Throw New Exception("" + captureResult.ResultCode.ToString())
             End If
@@ -733,7 +731,7 @@ Public Class Frm_TrabajadoresAlta
 
 
             ' Remaining scans shown to the user, for example 4 - 3 = 1 after the third capture.
-            Label1.Text = 4 - CInt(Contar.ToString())
+            Label1.Text = 4 - Contar
             Label20.Text = "VECES MAS"
 
             ' Four samples are collected per finger. At the fourth, the samples in PreEnrolar are
@@ -750,10 +748,9 @@ Public Class Frm_TrabajadoresAlta
 
                 If resultsEnroll.ResultCode = Constants.ResultCode.DP_SUCCESS Then
                     Dim template As Fmd = resultsEnroll.Data
-                    ' The threshold is DPFJ_PROBABILITY_ONE divided by 100000 and rounded:
-                    ' 2147483647 / 100000 ≈ 21475. Validar_Existente uses the same value, so both
-                    ' duplicate checks judge matches the same way; change them together.
-                    Dim score As Integer = 21475
+                    ' Validar_Existente uses the same threshold, so both duplicate checks judge
+                    ' matches the same way.
+                    Dim score As Integer = DPFJ_PROBABILITY_ONE / 100000
                     Dim huella_enc As Integer = 0
                     For h = 0 To 10
                         If Templates(h) Is Nothing Then
@@ -864,7 +861,7 @@ Public Class Frm_TrabajadoresAlta
                     ' Only this failure code resets Contar and PreEnrolar. For any other failing
                     ' code both are kept, so the next capture retries enrollment with one more
                     ' sample.
-                    If resultsEnroll.ResultCode = 96076080 Then
+                    If resultsEnroll.ResultCode = Constants.ResultCode.DP_ENROLLMENT_NOT_SAME_FINGER Then
                         Label20.Text = ""
                         Label1.Text = "El enrollamiento fallo, intenta nuevamente"
                         Contar = 0
@@ -1116,7 +1113,7 @@ Public Class Frm_TrabajadoresAlta
             ' Idd is the output parameter filled by Alta_Empleados. The value goes through
             ' ToString and CInt, so an empty or non-numeric result throws and lands in the Catch,
             ' which returns -1.
-            Id_Empleado = CInt((Cmd.Parameters("Idd").Value).ToString)
+            Id_Empleado = CInt(Cmd.Parameters("Idd").Value.ToString)
             Cn.Close()
         Catch ex As Exception
             Cn.Close()
@@ -1169,15 +1166,15 @@ Public Class Frm_TrabajadoresAlta
         Dim IdBase As Integer
         Dim Cve_Emp As String
         Dim i As Integer
-        Dim Indetificado As Integer
-        Dim Verificacion As Object
+        Dim Identificado As Integer
+        Dim Verificacion As IdentifyResult
         Dim Templates1 As Fmd
 
-        Indetificado = 0
+        Identificado = 0
         IdBase = 0
         Try
-            ' Same threshold as OnCaptured (2147483647 / 100000 ≈ 21475); keep the two in step.
-            Dim score As Integer = 21475
+            ' Same threshold as OnCaptured.
+            Dim score As Integer = DPFJ_PROBABILITY_ONE / 100000
             CnAcc.Open()
             CmdAcc.CommandText = "SELECT * FROM AS_Empleados WHERE AS_Status=1 order by AS_Id"
             CmdAcc.Connection = CnAcc
@@ -1190,9 +1187,7 @@ Public Class Frm_TrabajadoresAlta
                 For i = 1 To 10
                     ' A finger slot stored empty has no print to compare.
                     If DrAcc.Item("AS_Huella" & i).ToString = "" Then Continue For
-                    Templates1 = Nothing
                     Templates1 = Fmd.DeserializeXml(DrAcc.Item("AS_Huella" & i).ToString)
-                    Verificacion = Nothing
                     ' Each stored print of every active employee is identified against all slots
                     ' captured on this form, not only the new one. A match in any slot reports
                     ' that employee.
@@ -1200,14 +1195,13 @@ Public Class Frm_TrabajadoresAlta
                     If Verificacion.ResultCode <> DPUruNet.Constants.ResultCode.DP_SUCCESS Then
                         Throw New Exception("" + Verificacion.ResultCode.ToString())
                     End If
-                    ' Indexes.Length is turned to text and compared with 0 through VB conversion;
-                    ' any candidate counts as a match.
-                    If Verificacion.Indexes.Length.ToString <> 0 Then
+                    ' Any candidate counts as a match.
+                    If Verificacion.Indexes.Length <> 0 Then
                         Templates(Indice) = Nothing
                         CnAcc.Close()
                         MsgBox("El dedo ingresado pertenece a " + Cve_Emp + " " + nombre, MsgBoxStyle.Exclamation, Letrero)
                         Label1.Text = 4
-                        Indetificado = 1
+                        Identificado = 1
                         ' Exit While leaves both loops at the first matching employee.
                         Exit While
                     End If
@@ -1218,9 +1212,9 @@ Public Class Frm_TrabajadoresAlta
             CnAcc.Close()
             MsgBox(Err.Number & " " & Err.Description)
             ' A check that could not run refuses the print rather than pass it.
-            Indetificado = 1
+            Identificado = 1
         End Try
-        Return Indetificado
+        Return Identificado
     End Function
 
     Private Sub ComboBox4_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles C1.SelectedIndexChanged
