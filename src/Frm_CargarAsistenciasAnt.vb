@@ -1,15 +1,13 @@
-Imports MySql.Data.MySqlClient
-Imports System.Data.OleDb
 Public Class Frm_CargarAsistenciasAnt
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        If Trim(CType(Me.TextBox1, TextBox).Text) = "" Then
+        If Trim(Me.TextBox1.Text) = "" Then
             MsgBox("Primero Ingrese la contraseña", MsgBoxStyle.Information, Letrero)
-            Enfoca(CType(Me.TextBox1, TextBox))
+            Enfoca(Me.TextBox1)
             Exit Sub
         End If
-        If Trim(CType(Me.TextBox1, TextBox).Text) <> ContraTienda Then
+        If Trim(Me.TextBox1.Text) <> ContraTienda Then
             MsgBox("Contraseña incorrecta,verifique", MsgBoxStyle.Information, Letrero)
-            Enfoca(CType(Me.TextBox1, TextBox))
+            Enfoca(Me.TextBox1)
             Exit Sub
         End If
         'Verificando las fechas
@@ -25,17 +23,17 @@ Public Class Frm_CargarAsistenciasAnt
         End If
         ' Swapping reversed dates keeps the range ascending for the query.
         If CDate(M2.Text) < CDate(M1.Text) Then
-            Dim FecTemp As String = CStr(Me.M2.Text)
+            Dim FecTemp As String = Me.M2.Text
             Me.M2.Text = Me.M1.Text
             Me.M1.Text = FecTemp
         End If
         CnAcc.Open()
         Try
             CmdAcc.Connection = CnAcc
-            Dim horareloj As Date
+            Dim HoraEntradaProgramada As Date
             Dim puntual As Integer
             Dim FechaEntrada, FechaSComer, FechaRComer, FechaSPermiso, FechaRPermiso, FechaSalida As Date
-            Dim Strflds, strVflds, strflds1, strVflds1, strflds2, strVflds2, strVflds3 As String
+            Dim CampoEntrada, CampoRComer, CampoSComer, CampoSPermiso, CampoHoraEntrada, CampoRPermiso, CampoSalida As String
             Dim asistencia As Integer
             Dim Fechatrab As Date
             Dim FecI As Date, FecF As Date
@@ -50,42 +48,42 @@ Public Class Frm_CargarAsistenciasAnt
             Do While DrAcc.Read
                 ' Reset per record so a time read for one employee is not carried into the next
                 ' update.
-                Strflds = "" : strflds1 = "" : strflds2 = "" : strVflds = "" : strVflds1 = "" : strVflds2 = "" : strVflds3 = ""
+                CampoEntrada = "" : CampoSComer = "" : CampoHoraEntrada = "" : CampoRComer = "" : CampoSPermiso = "" : CampoRPermiso = "" : CampoSalida = ""
                 puntual = 0 : asistencia = 0
-                If Not IsDBNull(DrAcc.Item("ASR_Entr").ToString) And DrAcc.Item("ASR_Entr").ToString <> "" Then
+                If DrAcc.Item("ASR_Entr").ToString <> "" Then
                     FechaEntrada = CDate(DrAcc.Item("ASR_Entr").ToString)
                     ' MySQL datetime literal format.
-                    Strflds = "NS_Entrada='" & FechaEntrada.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                    CampoEntrada = "NS_Entrada='" & FechaEntrada.ToString("yyyy-MM-dd HH:mm:ss") & "',"
                 End If
-                If Not IsDBNull(DrAcc.Item("ASR_SComer").ToString) And DrAcc.Item("ASR_SComer").ToString <> "" Then
+                If DrAcc.Item("ASR_SComer").ToString <> "" Then
                     FechaSComer = CDate(DrAcc.Item("ASR_SComer").ToString)
-                    strflds1 = "NS_SComer='" & FechaSComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                    CampoSComer = "NS_SComer='" & FechaSComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
                 End If
-                If Not IsDBNull(DrAcc.Item("ASR_RComer").ToString) And DrAcc.Item("ASR_RComer").ToString <> "" Then
+                If DrAcc.Item("ASR_RComer").ToString <> "" Then
                     FechaRComer = CDate(DrAcc.Item("ASR_RComer").ToString)
-                    strVflds = "NS_RComer='" & FechaRComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                    CampoRComer = "NS_RComer='" & FechaRComer.ToString("yyyy-MM-dd HH:mm:ss") & "',"
                 End If
-                If Not IsDBNull(DrAcc.Item("ASR_SPermiso").ToString) And DrAcc.Item("ASR_SPermiso").ToString <> "" Then
+                If DrAcc.Item("ASR_SPermiso").ToString <> "" Then
                     FechaSPermiso = CDate(DrAcc.Item("ASR_SPermiso").ToString)
-                    strVflds1 = "NS_SPermiso='" & FechaSPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                    CampoSPermiso = "NS_SPermiso='" & FechaSPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
                 End If
-                If Not IsDBNull(DrAcc.Item("ASR_RPermiso").ToString) And DrAcc.Item("ASR_RPermiso").ToString <> "" Then
+                If DrAcc.Item("ASR_RPermiso").ToString <> "" Then
                     FechaRPermiso = CDate(DrAcc.Item("ASR_RPermiso").ToString)
-                    strVflds2 = "NS_RPermiso='" & FechaRPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                    CampoRPermiso = "NS_RPermiso='" & FechaRPermiso.ToString("yyyy-MM-dd HH:mm:ss") & "',"
                 End If
-                If Not IsDBNull(DrAcc.Item("ASR_Salida").ToString) And DrAcc.Item("ASR_Salida").ToString <> "" Then
+                If DrAcc.Item("ASR_Salida").ToString <> "" Then
                     FechaSalida = CDate(DrAcc.Item("ASR_Salida").ToString)
-                    strVflds3 = "NS_Salida='" & FechaSalida.ToString("yyyy-MM-dd HH:mm:ss") & "',"
+                    CampoSalida = "NS_Salida='" & FechaSalida.ToString("yyyy-MM-dd HH:mm:ss") & "',"
                     ' Attendance counts only when an exit time was recorded.
                     asistencia = 1
                 End If
-                If Not IsDBNull(DrAcc.Item("HoraE").ToString) And DrAcc.Item("HoraE").ToString <> "" Then
-                    horareloj = CDate(DrAcc.Item("HoraE").ToString)
+                If DrAcc.Item("HoraE").ToString <> "" Then
+                    HoraEntradaProgramada = CDate(DrAcc.Item("HoraE").ToString)
                     ' Only the time of day is stored for the scheduled start.
-                    strflds2 = "NS_HoraEntrada='" & horareloj.ToString("HH:mm:ss") & "',"
+                    CampoHoraEntrada = "NS_HoraEntrada='" & HoraEntradaProgramada.ToString("HH:mm:ss") & "',"
                 End If
                 'PUNTUAL: only a record with its own entry time can be punctual.
-                If Strflds <> "" AndAlso horareloj.TimeOfDay > FechaEntrada.TimeOfDay Then
+                If CampoEntrada <> "" AndAlso HoraEntradaProgramada.TimeOfDay > FechaEntrada.TimeOfDay Then
                     puntual = 1
                 Else
                     puntual = 0
@@ -100,7 +98,7 @@ Public Class Frm_CargarAsistenciasAnt
                     ' the fixed store, punctuality and attendance fields always close the SET list. A
                     ' central row that doesn't match the worker and date is not created, only left
                     ' untouched.
-                    .CommandText = "UPDATE NS_Registros SET " & Strflds & strflds1 & strVflds & strVflds1 & strVflds2 & strVflds3 & strflds2 & "NS_TiendaRegistro=" & NTienda & ",NS_Puntual=" & puntual & ",NS_Asistencia=" & asistencia & " WHERE NSR_IdTrab=@IdTrab AND NS_FecReg='" & Fechatrab.ToString("yyyy-MM-dd") & "'"
+                    .CommandText = "UPDATE NS_Registros SET " & CampoEntrada & CampoSComer & CampoRComer & CampoSPermiso & CampoRPermiso & CampoSalida & CampoHoraEntrada & "NS_TiendaRegistro=" & NTienda & ",NS_Puntual=" & puntual & ",NS_Asistencia=" & asistencia & " WHERE NSR_IdTrab=@IdTrab AND NS_FecReg='" & Fechatrab.ToString("yyyy-MM-dd") & "'"
                     .Parameters.Clear()
                     .Parameters.AddWithValue("@IdTrab", DrAcc.Item("ASR_IdEmp").ToString)
                     .ExecuteNonQuery()
