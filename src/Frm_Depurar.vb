@@ -1,6 +1,3 @@
-Imports System.Data.OleDb
-Imports System.Data.SqlClient
-Imports System.IO
 Public Class Frm_Depurar
 
     Private Sub Btn_Aceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_Aceptar.Click

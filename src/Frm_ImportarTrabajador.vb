@@ -1,6 +1,3 @@
-Imports System.Data.OleDb
-Imports ADODB
-
 Public Class Frm_ImportarTrabajador
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
