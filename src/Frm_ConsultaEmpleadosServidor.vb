@@ -46,7 +46,7 @@ Public Class Frm_ConsultaEmpleadosServidor
         End Try
     End Sub
 
-    Private Sub Frm_ConsultaEmpleados_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_ConsultaEmpleadosServidor_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dg1.Rows.Clear()
         Dg1.Columns.Clear()
         ' Cells 0, 1 and 2 hold id, key and full name, the order CellDoubleClick copies from.

@@ -62,12 +62,12 @@ Public Class Frm_Depurar
                 If Not IsDBNull(Dr("DQImagen")) Then
                     Dim Bytes As Byte() = DirectCast(Dr("DQImagen"), Byte())
                     Dim Foto As System.Drawing.Image
-                    Dim MemoryStreams As New IO.MemoryStream(Bytes)
-                    Foto = System.Drawing.Image.FromStream(MemoryStreams)
+                    Dim ms As New IO.MemoryStream(Bytes)
+                    Foto = System.Drawing.Image.FromStream(ms)
                     ' The employee id names the file, so a reload overwrites the earlier photo.
                     Foto.Save("C:\Empleados\" & Dr("DQId_Empleado").ToString() & ".jpg")
                     Foto.Dispose()
-                    MemoryStreams.Dispose()
+                    ms.Dispose()
                 End If
                 ACn.Close()
             End While

@@ -18,14 +18,12 @@ Public Class Frm_ImportarTrabajador
             Enfoca(TextBox1)
             Exit Sub
         End If
-        Dim Cadena As String
         Dim Existe As Integer = 0
 
         ' The local lookup uses the typed code, but the deletes below use the server id in
         ' TextBox3. This only works because the import stores the server id as AS_Id.
-        Cadena = "SELECT * FROM AS_Empleados WHERE AS_CveEmp=?"
         CnAcc.Open()
-        CmdAcc.CommandText = Cadena
+        CmdAcc.CommandText = "SELECT * FROM AS_Empleados WHERE AS_CveEmp=?"
         CmdAcc.Parameters.Clear()
         CmdAcc.Parameters.AddWithValue("@CveEmp", TextBox1.Text)
         DrAcc = CmdAcc.ExecuteReader

@@ -1,6 +1,4 @@
 Public Class Frm_IncapacidadesConsultar
-    Private Sub Frm_IncapacidadesConsultar_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-    End Sub
     Private Sub TextBox1_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         If Asc(e.KeyChar) = 13 Then
             e.Handled = True
@@ -36,7 +34,7 @@ Public Class Frm_IncapacidadesConsultar
             CnAcc.Close()
         End Try
     End Sub
-    Private Sub Frm_ConsultaEmpleados_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub Frm_IncapacidadesConsultar_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Dg1.Rows.Clear()
         Dg1.Columns.Clear()
         Dg1.Columns.Add("IdInca", "ID")

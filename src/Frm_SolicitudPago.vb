@@ -11,12 +11,12 @@ Public Class Frm_SolicitudPago
     Private Sub TextBox1_LostFocus(sender As Object, e As EventArgs) Handles TextBox1.LostFocus
         TextBox2.Text = ""
         If Trim(TextBox1.Text) <> "" Then
-            Dim Nombre As String
-            Nombre = "SELECT AS_Id,AS_Nombre + ' ' + AS_Paterno + ' ' + AS_Materno FROM AS_Empleados WHERE AS_CveEmp='" & Replace(TextBox1.Text, "'", "''") & "' AND AS_Status=1"
+            Dim Sql As String
+            Sql = "SELECT AS_Id,AS_Nombre + ' ' + AS_Paterno + ' ' + AS_Materno FROM AS_Empleados WHERE AS_CveEmp='" & Replace(TextBox1.Text, "'", "''") & "' AND AS_Status=1"
             CnAcc.Open()
             Try
                 CmdAcc.Connection = CnAcc
-                CmdAcc.CommandText = Nombre
+                CmdAcc.CommandText = Sql
                 DrAcc = CmdAcc.ExecuteReader
                 ' If several active rows share the code, the last one read fills both boxes.
                 While DrAcc.Read
@@ -48,7 +48,6 @@ Public Class Frm_SolicitudPago
                 M1.Focus()
             Else
                 Dim Fecha1 As Date = CDate(M1.Text)
-                Cmd.CommandText = "SELECT NS_Asistencia FROM "
                 Cmd.CommandText = "SELECT NS_Id FROM NS_SolicitudPago WHERE NS_Empleado=@Empleado AND NSFecReg=@Fecha"
                 Cmd.Parameters.Clear()
                 Cmd.Parameters.AddWithValue("@Empleado", Txt_IdEmpleado.Text)
