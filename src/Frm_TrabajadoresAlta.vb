@@ -675,7 +675,7 @@ Public Class Frm_TrabajadoresAlta
     Public Function CheckCaptureResult(ByVal captureResult As CaptureResult) As Boolean
         If captureResult.Data Is Nothing Or captureResult.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
             If captureResult.ResultCode <> Constants.ResultCode.DP_SUCCESS Then
-                Throw New Exception("" + captureResult.ResultCode.ToString())
+                Throw New Exception(captureResult.ResultCode.ToString())
             End If
 
             If (captureResult.Quality <> Constants.CaptureQuality.DP_QUALITY_CANCELED) Then
@@ -717,7 +717,7 @@ Public Class Frm_TrabajadoresAlta
             Dim resultsExtrac As DataResult(Of Fmd) = FeatureExtraction.CreateFmdFromFid(captureResult.Data, Constants.Formats.Fmd.ANSI)
             If (resultsExtrac.ResultCode <> Constants.ResultCode.DP_SUCCESS) Then
                 ' Display errors
-                Throw New Exception("" + resultsExtrac.ResultCode.ToString())
+                Throw New Exception(resultsExtrac.ResultCode.ToString())
             End If
 
             ' Display fingerprint image
@@ -1193,7 +1193,7 @@ Public Class Frm_TrabajadoresAlta
                     ' that employee.
                     Verificacion = DPUruNet.Comparison.Identify(Templates1, 0, Templates, score, 2)
                     If Verificacion.ResultCode <> DPUruNet.Constants.ResultCode.DP_SUCCESS Then
-                        Throw New Exception("" + Verificacion.ResultCode.ToString())
+                        Throw New Exception(Verificacion.ResultCode.ToString())
                     End If
                     ' Any candidate counts as a match.
                     If Verificacion.Indexes.Length <> 0 Then

@@ -97,7 +97,7 @@ Module Globales
             Dim resultStart As Constants.ResultCode = LectAct.CaptureAsync(Constants.Formats.Fid.ANSI, Constants.CaptureProcessing.DP_IMG_PROC_DEFAULT, LectAct.Capabilities.Resolutions(0))
 
             If (resultStart <> Constants.ResultCode.DP_SUCCESS) Then
-                Throw New Exception("" + resultStart.ToString())
+                Throw New Exception(resultStart.ToString())
             End If
             Return True
         Catch ex As Exception
