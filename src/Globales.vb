@@ -258,7 +258,7 @@ Module Globales
 
         ' Records today's entry once per employee and day; a second call only reports the stored
         ' entry time.
-        Dim IdTipoE As Integer
+        Dim Comer As Integer
         Dim DiaEntrada, HoraEnt As Date
         Dim Huella As String
         Dim Existe As Integer
@@ -272,7 +272,7 @@ Module Globales
         CmdAcc.CommandText = "SELECT TE_Come FROM AS_Empleados INNER JOIN AS_TipoEmpleado on AS_TipoEmpleado.TE_Id=AS_Empleados.AS_TipoEmpleado WHERE AS_Id=" & IdEmpleado1
         DrAcc = CmdAcc.ExecuteReader
         While DrAcc.Read
-            IdTipoE = DrAcc("TE_Come").ToString
+            Comer = DrAcc("TE_Come").ToString
         End While
         CnAcc.Close()
 
@@ -312,13 +312,13 @@ Module Globales
             ' With DiaActual 7 and TEBodega 0, every employee is treated as taking no meal, so the
             ' row is written with the meal already filled in.
             If DiaActual = 7 And TEBodega = 0 Then
-                IdTipoE = 0
+                Comer = 0
             End If
             ' An employee whose TE_Come is 0 gets the second insert, which fills ASR_SComer and
             ' ASR_RComer with the entry time. That zero-length meal lets Registra_Salida pass its
             ' meal checks and subtract nothing, and makes Registra_SComer answer that the meal is
             ' already recorded.
-            If IdTipoE <> 0 Then
+            If Comer <> 0 Then
                 CmdAcc.CommandText = "INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_Entr,ASR_HorasTrabajar,ASR_DiaActual,ASR_Subir,ASR_HoraEntrada,ASR_Retardo)VALUES(" & IdEmpleado1 & ",'" & Format(DiaEntrada, "dd/MM/yyyy") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','08:30:00',1,1,'" & DateTime.Now.ToString("HH:mm:ss") & "'," & Retardo & ")"
             Else
                 CmdAcc.CommandText = "INSERT INTO AS_Registros(ASR_IdEmp,ASR_Fecha,ASR_Entr,ASR_SComer,ASR_RComer,ASR_HorasTrabajar,ASR_DiaActual,ASR_Subir,ASR_HoraEntrada,ASR_Retardo)VALUES(" & IdEmpleado1 & ",'" & Format(DiaEntrada, "dd/MM/yyyy") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','" & Format(DiaEntrada, "dd/MM/yyyy HH:mm:ss") & "','08:30:00',1,1,'" & DateTime.Now.ToString("HH:mm:ss") & "'," & Retardo & ")"
@@ -902,7 +902,7 @@ Module Globales
 
                 While DrAcc.Read
                     ' TE_HorasXTrabajar is read as "HH:mm", so "08:00" gives 480 minutes.
-                    MinutosXTrabajar = CInt(Mid(DrAcc("TE_HorasXTrabajar").ToString, 1, 2)) * 60
+                    MinutosXTrabajar = CDbl(Mid(DrAcc("TE_HorasXTrabajar").ToString, 1, 2)) * 60
                     MinutosXTrabajar = MinutosXTrabajar + CInt(Mid(DrAcc("TE_HorasXTrabajar").ToString, 4, 2))
                     Comer = CInt(DrAcc("TE_Come").ToString)
 
